@@ -1,0 +1,37 @@
+Public NotInheritable Class fmAboutDecklister
+
+    Private Sub fmAboutDecklister_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        ' Set the title of the form.
+        Dim applicationTitle As String
+        ' In VB a Nothing Title also equals "", so both fall back to the assembly name.
+        If My.Application.Info.Title <> "" Then
+            applicationTitle = My.Application.Info.Title
+        Else
+            applicationTitle = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
+        End If
+        Me.Text = String.Format("About {0}", applicationTitle)
+        ' Initialize all of the text displayed on the About Box.
+        Me.LabelProductName.Text = My.Application.Info.ProductName
+        Me.LabelVersion.Text = String.Format("Version {0}", My.Application.Info.Version.ToString)
+        Me.LabelCopyright.Text = My.Application.Info.Copyright
+        Me.LabelCompanyName.Text = My.Application.Info.CompanyName
+        Me.TextBoxDescription.Text = My.Application.Info.Description
+    End Sub
+
+    ''' <summary>
+    ''' Escape also triggers this, because OKButton is the form's CancelButton.
+    ''' </summary>
+    Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
+        Me.Close()
+    End Sub
+
+    Private Sub LogoPictureBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogoPictureBox.Click
+
+        ' On .NET Framework, Start goes through the shell, so the URL opens in the default
+        ' browser.
+        System.Diagnostics.Process.Start("http://vendor.example/")
+
+    End Sub
+
+End Class

@@ -1,0 +1,11 @@
+Public Class fmUpdate
+
+    Private Sub btnRegister_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRegister.Click
+
+        ' Opens the page in the default browser. The button's DialogResult then closes the dialog
+        ' with OK.
+        System.Diagnostics.Process.Start("http://downloads.example/decklister/")
+
+    End Sub
+
+End Class
