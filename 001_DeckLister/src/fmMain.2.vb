@@ -9,9 +9,10 @@ Partial Public Class fmMain
 
 #Region "Fields"
     Private ChangesMade As Boolean
-    Private frmPopup As fmPopup
-    Private CurrentDeck As Deck
-    Private CardDataQueue As Workqueue
+    Private EnableFeatures As Boolean
+    Private frmPopup As New fmPopup
+    Private CurrentDeck As New Deck
+    Private CardDataQueue As New Workqueue
     Private Pref_CardImage As Boolean
     Private InitialLoad, MaindeckFirst As Boolean
     Private ShowLoadingImage, ReloadImages, ReloadData, ShowCard As Boolean
@@ -51,11 +52,11 @@ Partial Public Class fmMain
 #End Region
 
 #Region "Card Image Display"
-    Private Sub grdMain_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub grdMain_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdMain.MouseEnter
         ShowCard = True
     End Sub
 
-    Private Sub grdMain_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub grdMain_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdMain.RowEnter
         CurrentGridRowIndex = e.RowIndex
         PopulateCardImage(e, Me.grdMain)
         ShowCard = True
@@ -168,7 +169,7 @@ Partial Public Class fmMain
 
 #Region "Context Menu - Maindeck"
 
-    Private Sub mnuPrintProxies_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintProxies_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintProxies_1.Click
         Print.ProxyCount = 1
         ' colDeckIndex holds the row's position in CurrentDeck.CardList. The grid must be rebuilt
         ' after every list change, or this picks the wrong card.
@@ -176,54 +177,54 @@ Partial Public Class fmMain
         Print.Print(pfd, Print.PrintMode.Proxy)
     End Sub
 
-    Private Sub mnuPrintProxies_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintProxies_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintProxies_2.Click
         Print.ProxyCount = 2
         Print.ProxyImage = Bitmap.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(CurrentDeck.CardList(grdMain.Rows(CurrentGridRowIndex).Cells(colDeckIndex.Index).Value).Name).Image))
         Print.Print(pfd, Print.PrintMode.Proxy)
     End Sub
 
-    Private Sub mnuPrintProxies_3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintProxies_3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintProxies_3.Click
         Print.ProxyCount = 3
         Print.ProxyImage = Bitmap.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(CurrentDeck.CardList(grdMain.Rows(CurrentGridRowIndex).Cells(colDeckIndex.Index).Value).Name).Image))
         Print.Print(pfd, Print.PrintMode.Proxy)
     End Sub
 
-    Private Sub mnuPrintProxies_4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintProxies_4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintProxies_4.Click
         Print.ProxyCount = 4
         Print.ProxyImage = Bitmap.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(CurrentDeck.CardList(grdMain.Rows(CurrentGridRowIndex).Cells(colDeckIndex.Index).Value).Name).Image))
         Print.Print(pfd, Print.PrintMode.Proxy)
     End Sub
 
-    Private Sub mnuPrintByType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintByType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintByType.Click
         Print.DeckListText = Export.Text.Generate(CurrentDeck, DeckType.ByType)
         Print.Print(pfd, Print.PrintMode.Normal)
     End Sub
 
-    Private Sub mnuPrintByColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPrintByColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintByColor.Click
         Print.DeckListText = Export.Text.Generate(CurrentDeck, DeckType.ByColor)
         Print.Print(pfd, Print.PrintMode.Normal)
     End Sub
 #End Region
 
 #Region "Context Menu - Sideboard"
-    Private Sub rbSideboard_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rbSideboard_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbSideboard.CheckedChanged
         ReloadData = True
         ReloadImages = True
     End Sub
 
-    Private Sub ShuffleAndCutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShuffleAndCutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShuffleAndCutToolStripMenuItem.Click
         NavToPriceSite("http://www.shuffleandcut.com/content/page/game/game/1/edition/dig:{0}", Me.grdMain, CurrentGridRowIndex)
     End Sub
 
-    Private Sub SmedlockToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SmedlockToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SmedlockToolStripMenuItem.Click
         NavToPriceSite("http://smedlock.com/Merchant2/merchant.mvc?search={0}&store_code=S&screen=SRCH", Me.grdMain, CurrentGridRowIndex)
     End Sub
 
-    Private Sub MTGFanaticToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MTGFanaticToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MTGFanaticToolStripMenuItem.Click
         NavToPriceSite("http://www.mtgfanatic.com/store/viewproducts.aspx?Search={0}", Me.grdMain, CurrentGridRowIndex)
     End Sub
 
-    Private Sub TrollAndToadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrollAndToadToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrollAndToadToolStripMenuItem.Click
         NavToPriceSite("http://www.trollandtoad.com/products/search.php?searchmode=basic&search_words={0}&search_category=1041&Image1.x=0&Image1.y=0", Me.grdMain, CurrentGridRowIndex)
     End Sub
 
@@ -231,7 +232,7 @@ Partial Public Class fmMain
 
 #Region "Context Menu - Other"
 
-    Private Sub mnuEditRenameDeck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEditRenameDeck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditRenameDeck.Click
         Dim NewDeckName As String
 
         ' InputBox returns an empty string on Cancel, so Cancel leaves the name unchanged.
@@ -246,7 +247,38 @@ Partial Public Class fmMain
 
     End Sub
 
-    Private Sub mnuCommunityLogout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuCommunityLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommunityLogin.Click
+        Using f As New fmLogin
+            If f.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                CurrentUsername = f.Username
+                CurrentPassword = f.Password
+            End If
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Sends the deck's saved file to the deck host and shows its reply.
+    ''' </summary>
+    Private Sub mnuCommunityUpload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommunityUpload.Click
+        If CurrentFileName.Length > 0 Then
+            MessageBox.Show(Upload.Send(CurrentFileName), "Deck Lister")
+        Else
+            MessageBox.Show("Save the deck before uploading it.", "Deck Lister")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Saves the named deck from the deck host into the Decks folder.
+    ''' </summary>
+    Private Sub mnuCommunityDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommunityDownload.Click
+        Dim DeckName As String = CleanBadCharacters(InputBox("Enter the name of the deck to download.", "Deck Lister"))
+        If DeckName.Length > 0 Then
+            Upload.Recieve(DeckName, InitialDirectory & "\Decks\" & DeckName)
+            MessageBox.Show("The deck was saved in " & InitialDirectory & "\Decks.", "Deck Lister")
+        End If
+    End Sub
+
+    Private Sub mnuCommunityLogout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommunityLogout.Click
         ' Clears the stored credentials. Nothing else is reset.
         CurrentUsername = String.Empty
         CurrentPassword = String.Empty
@@ -290,7 +322,7 @@ Partial Public Class fmMain
 
 #Region "Tab - Sideboard"
 
-    Private Sub grdSideboard_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub grdSideboard_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdSideboard.RowEnter
         CurrentGridRowIndex_Sideboard = e.RowIndex
         PopulateCardImage(e, Me.grdSideboard)
         ShowCard = True
@@ -382,7 +414,7 @@ Partial Public Class fmMain
     ''' and removes the sideboard row. If the card is not in the main deck, the sideboard entry
     ''' itself is appended there.
     ''' </summary>
-    Private Sub btnMoveAllToMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnMoveAllToMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveAllToMain.Click
         Dim Index_SB, Index_MD As Integer
         Dim CardName As String
 
@@ -417,7 +449,7 @@ Partial Public Class fmMain
     ''' Mirror of btnMoveAllToMain: main 4 and sideboard 1 gives sideboard 5 and removes the main
     ''' row.
     ''' </summary>
-    Private Sub btnMoveAllToSide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)   'Main
+    Private Sub btnMoveAllToSide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveAllToSide.Click   'Main
         Dim Index_SB, Index_MD As Integer
         Dim CardName As String
 
@@ -446,7 +478,7 @@ Partial Public Class fmMain
     ''' Moves a single copy. Sideboard 1 and no main entry gives a new main row of 1, and the
     ''' sideboard row is removed when its count reaches zero.
     ''' </summary>
-    Private Sub btnMove1ToMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)   'Sideboard
+    Private Sub btnMove1ToMain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMove1ToMain.Click   'Sideboard
         Dim Index_SB, Index_MD As Integer
         Dim CardName As String
 
@@ -479,7 +511,7 @@ Partial Public Class fmMain
         End If
     End Sub
 
-    Private Sub btnMove1ToSide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnMove1ToSide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMove1ToSide.Click
         Dim Index_SB, Index_MD As Integer
         Dim CardName As String
 

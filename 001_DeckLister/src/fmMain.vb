@@ -503,7 +503,7 @@ Partial Public Class fmMain
 #End Region
 
 #Region "Grid Methods"
-    Private Sub ReloadImageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ReloadImageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReloadImageToolStripMenuItem.Click
         Dim wqi As New Web.WorkqueueItem
         If Me.CurrentGridRowIndex > -1 AndAlso Me.grdMain.Rows.Count > 0 Then
             wqi.Name = Convert.ToString(Me.grdMain.Rows.Item(Me.CurrentGridRowIndex).Cells(colCardName.Index).Value)
@@ -550,7 +550,7 @@ Partial Public Class fmMain
                 .Cells.Item(colCardCost.Index).Value = coll.ManaCost.Replace(" or ", "/")
                 .Cells.Item(colCMC.Index).Value = coll.ConvertedManaCost
                 .Cells.Item(colCardQuantity.Index).Value = Crd.Quantity
-                .Cells.Item(colDeckIndex.Index).Value = 0
+                .Cells.Item(colDeckIndex.Index).Value = grd.Rows.Count
 
             End With
         Else
@@ -561,7 +561,7 @@ Partial Public Class fmMain
                 .Cells.Item(colCardCost.Index).Value = ""
                 .Cells.Item(colCMC.Index).Value = ""
                 .Cells.Item(colCardQuantity.Index).Value = Crd.Quantity
-                .Cells.Item(colDeckIndex.Index).Value = 0
+                .Cells.Item(colDeckIndex.Index).Value = grd.Rows.Count
 
             End With
         End If
@@ -610,7 +610,7 @@ Partial Public Class fmMain
 
 #Region "Commands"
 
-    Private Sub mnuRename_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuRename_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRename.Click
         Dim st As String = ""
         Dim dc As New DeckCard
         If CurrentGridRowIndex > -1 AndAlso grdMain.Rows.Count > 0 Then
@@ -637,7 +637,7 @@ Partial Public Class fmMain
     End Sub
 
 
-    Private Sub mnuNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNew.Click
         If ChangesMade AndAlso Not SavePrompt() Then Exit Sub
 
         'Make a new deck
@@ -680,7 +680,7 @@ Partial Public Class fmMain
 
     End Function
 
-    Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
         Dim i As Integer = 0
         If SavePrompt() Then
             ofd.Filter = "XML Files|*.xml"
@@ -721,7 +721,7 @@ Partial Public Class fmMain
     End Sub
 
 
-    Private Sub mnuSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSave.Click
         ' Nothing is written while the main grid is empty.
         If Me.grdMain.Rows.Count > 0 Then
             If General.CurrentFileName.Length > 0 Then
@@ -733,7 +733,7 @@ Partial Public Class fmMain
         End If
     End Sub
 
-    Private Sub mnuSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveAs.Click
         If Me.grdMain.Rows.Count > 0 Then
             sfd.Filter = "XML Files|*.xml"
             sfd.FileName = CleanBadCharacters(CurrentDeck.Name)
@@ -746,7 +746,7 @@ Partial Public Class fmMain
         End If
     End Sub
 
-    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         Me.Close()
     End Sub
 
@@ -774,7 +774,7 @@ Partial Public Class fmMain
         Return res
     End Function
 
-    Private Sub mnuExportHTMLByTypeShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExportHTMLByTypeShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportHTMLByTypeShow.Click
         If CurrentDeck.Name.Length > 0 Then
             Dim f As New fmHTML(Export.HTML.Generate(CurrentDeck, DeckType.Type))
             f.ShowDialog(Me)
@@ -782,13 +782,13 @@ Partial Public Class fmMain
         End If
     End Sub
 
-    Private Sub mnuExportHTMLByTypeSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExportHTMLByTypeSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportHTMLByTypeSave.Click
         If CurrentDeck.Name.Length > 0 Then
             IO.IO.SaveFile(CurrentDeck.Name & ".html", Export.HTML.Generate(CurrentDeck, DeckType.Type))
         End If
     End Sub
 
-    Private Sub mnuExportHTMLByColorShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExportHTMLByColorShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportHTMLByColorShow.Click
         If CurrentDeck.Name.Length > 0 Then
             Dim f As New fmHTML(Export.HTML.Generate(CurrentDeck, DeckType.Color))
             f.ShowDialog(Me)
@@ -796,13 +796,13 @@ Partial Public Class fmMain
         End If
     End Sub
 
-    Private Sub mnuExportHTMLByColorSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExportHTMLByColorSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportHTMLByColorSave.Click
         If CurrentDeck.Name.Length > 0 Then
             IO.IO.SaveFile(CurrentDeck.Name & ".html", Export.HTML.Generate(CurrentDeck, DeckType.Color))
         End If
     End Sub
 
-    Private Sub mnuExportTextByTypeShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExportTextByTypeShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportTextByTypeShow.Click
         If CurrentDeck.Name.Length > 0 Then
             Dim f As New fmHTML(Export.Text.Generate(CurrentDeck, DeckType.Type))
             f.ShowDialog(Me)
@@ -810,13 +810,13 @@ Partial Public Class fmMain
         End If
     End Sub
 
-    Private Sub mnuExportTextByTypeSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExportTextByTypeSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportTextByTypeSave.Click
         If CurrentDeck.Name.Length > 0 Then
             IO.IO.SaveFile(CurrentDeck.Name & ".txt", Export.Text.Generate(CurrentDeck, DeckType.Type))
         End If
     End Sub
 
-    Private Sub mnuExportTextByColorShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExportTextByColorShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportTextByColorShow.Click
         If CurrentDeck.Name.Length > 0 Then
             Dim f As New fmHTML(Export.Text.Generate(CurrentDeck, DeckType.Color))
             f.ShowDialog(Me)
@@ -824,7 +824,7 @@ Partial Public Class fmMain
         End If
     End Sub
 
-    Private Sub mnuExportTextByColorSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuExportTextByColorSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExportTextByColorSave.Click
         If CurrentDeck.Name.Length > 0 Then
             IO.IO.SaveFile(CurrentDeck.Name & ".txt", Export.Text.Generate(CurrentDeck, DeckType.Color))
         End If
@@ -833,7 +833,7 @@ Partial Public Class fmMain
 #End Region
 
 #Region "Analysis"
-    Private Sub mnuAnalizeOpeningHand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAnalizeOpeningHand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnalizeOpeningHand.Click
         Dim f As New fmOpeningHand(CurrentDeck, True)
         If f.NotEnoughCards Then
             MessageBox.Show("You must have at least 10 cards in your deck.", "Deck Lister", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -845,7 +845,7 @@ Partial Public Class fmMain
 #End Region
 
 #Region "Links"
-    Private Sub GathererToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GathererToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GathererToolStripMenuItem.Click
         If String.Equals(Me.GathererToolStripMenuItem.Text, "Gatherer") Then
             Process.Start("http://gatherer.wizards.com/Pages/Default.aspx")
         Else

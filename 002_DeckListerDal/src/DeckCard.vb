@@ -14,6 +14,13 @@
         Working
         Ok
         [Error] = -1
+        ' The names the program's other parts use for the same three states.
+        Waiting = Working
+        NotImage = Working
+        Added = Working
+        Success = Ok
+        Image = Ok
+        Failed = [Error]
     End Enum
 
     Sub New()

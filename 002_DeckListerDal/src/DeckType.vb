@@ -6,4 +6,9 @@ Public Enum DeckType As Integer
     MagicDeck
     MagicCardList
     DeckComposition
+    ByType
+    ByColor
+    Type = ByType
+    Color = ByColor
+    ForComposition = DeckComposition
 End Enum

@@ -14,6 +14,7 @@ Module General
         output.Color = FromCard.Color
         output.Expansion = FromCard.Expansion
         output.ManaCost = FromCard.ManaCost
+        output.ConvertedManaCost = FromCard.ConvertedManaCost
         output.Rarity = FromCard.Rarity
         output.Text = FromCard.Text
         output.Type = FromCard.Type

@@ -8,6 +8,10 @@ Public Class Print
         Proxies
         DeckList
         ProxyDeck
+        ' The names the program uses for the same three documents.
+        Proxy = Proxies
+        Normal = DeckList
+        CardImageList = ProxyDeck
     End Enum
     Private Shared m_ProxyCount As Integer 'Setting To read Proxy Count Property
     Private Shared m_ProxyImage As Bitmap
@@ -63,7 +67,7 @@ Public Class Print
         m_Initalized = True
 
     End Sub
-    Public Shared Sub PrintSetUp(ByVal pfd As PrintDialog, ByVal Mode As PrintMode)
+    Public Shared Sub Print(ByVal pfd As PrintDialog, ByVal Mode As PrintMode)
         ' Init must run first, because it attaches the page handlers that draw each document.
         If m_Initalized Then
 

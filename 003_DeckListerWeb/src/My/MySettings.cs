@@ -1,0 +1,15 @@
+namespace DeckLister.Web.My
+{
+    /// <summary>
+    /// This part keeps no settings of its own.
+    /// </summary>
+    internal sealed partial class MySettings : global::System.Configuration.ApplicationSettingsBase
+    {
+        private static MySettings defaultInstance = (MySettings)global::System.Configuration.ApplicationSettingsBase.Synchronized(new MySettings());
+
+        public static MySettings Default
+        {
+            get { return defaultInstance; }
+        }
+    }
+}
