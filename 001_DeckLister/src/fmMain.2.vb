@@ -14,7 +14,7 @@ Partial Public Class fmMain
     Private CurrentDeck As New Deck
     Private CardDataQueue As New Workqueue
     Private Pref_CardImage As Boolean
-    Private InitialLoad, MaindeckFirst As Boolean
+    Private InitialLoad As Boolean = True, MaindeckFirst As Boolean = True
     Private ShowLoadingImage, ReloadImages, ReloadData, ShowCard As Boolean
     Private CurrentGridRowIndex, CurrentGridRowIndex_Sideboard As Integer
 
