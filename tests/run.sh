@@ -16,7 +16,7 @@ display=()
 [ -n "${DISPLAY:-}" ] || display=(xvfb-run -a -s "-screen 0 1280x1024x24")
 status=0
 HOME=$(mktemp -d) http_proxy=http://127.0.0.1:$port MONO_IOMAP=all "${display[@]}" \
-    mono "$runner" tests/bin/Debug/DeckLister.Tests.dll -noshadow -parallel none -xml "$results" || status=$?
+    timeout 1200 mono "$runner" tests/bin/Debug/DeckLister.Tests.dll -noshadow -parallel none ${XUNIT_ARGS:-} -xml "$results" || status=$?
 python3 - "$results" <<'PY'
 import sys, xml.etree.ElementTree as ET
 a = ET.parse(sys.argv[1]).getroot().find("assembly")

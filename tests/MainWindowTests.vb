@@ -1,0 +1,377 @@
+Imports DeckLister.Dal
+
+''' <summary>
+''' Each test opens the main window as the program does, goes past the register reminder, and
+''' drives its menus and controls as a user would. Card data comes from the stand-in server.
+''' </summary>
+Public Class MainWindowTests
+    Implements IDisposable
+
+    Private ReadOnly Ui As New Ui
+    Private Main As fmMain
+    Private ReadOnly Folder As String = TempFile("")
+
+    Public Sub New()
+        Ready()
+        System.IO.Directory.CreateDirectory(Folder)
+        Open()
+    End Sub
+
+    Private Sub Open()
+        Ui.Answer("Continue")
+        Main = New fmMain
+        Main.Show()
+        Ui.WaitFor(Function() Main.lblQuantity.Text.Length > 0)
+    End Sub
+
+    Private Sub Close()
+        Main.Close()
+        Ui.WaitFor(Function() Main.IsDisposed)
+    End Sub
+
+    Private ReadOnly Property Deck() As Deck
+        Get
+            Return CType(GetType(fmMain).GetField("CurrentDeck", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Main), Deck)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' "name xquantity" for each row of the grid.
+    ''' </summary>
+    Private Function Rows(ByVal Grid As DataGridView) As String
+        Return String.Join(", ", Grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(Main.colCardName.Index).Value.ToString & " x" & r.Cells(Main.colCardQuantity.Index).Value.ToString))
+    End Function
+
+    Private Sub NewDeck(ByVal Name As String)
+        Ui.Answer("OK", Name)
+        Main.mnuNew.PerformClick()
+        Ui.WaitFor(Function() Main.gbAdd.Enabled AndAlso Main.Text.Contains("[" & Name & "]") AndAlso Main.grdMain.Rows.Count = 0)
+    End Sub
+
+    Private Sub Add(ByVal Name As String, ByVal Quantity As Integer, Optional ByVal Sideboard As Boolean = False)
+        Main.rbSideboard.Checked = Sideboard
+        Main.rbMainDeck.Checked = Not Sideboard
+        Main.txtName.Text = Name
+        Main.numQTY.Value = Quantity
+        Main.btnAdd.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Waits until every card's lookup is over and the grids show the deck.
+    ''' </summary>
+    Private Sub Settle()
+        Ui.WaitFor(Function() Deck.CardList.Concat(Deck.Sideboard).All(Function(c) c.Status <> DeckCard.WorkStatus.Working) AndAlso Not Main.picLoading.Visible _
+                       AndAlso Main.grdMain.Rows.Count = Deck.CardList.Count AndAlso Main.grdSideboard.Rows.Count = Deck.Sideboard.Count)
+        Ui.Pump(300)
+    End Sub
+
+    Private Sub Choose(ByVal Grid As DataGridView, ByVal Row As Integer)
+        Grid.CurrentCell = Grid.Rows(Row).Cells(1)
+        Ui.Pump(200)
+    End Sub
+
+    ''' <summary>
+    ''' A cached green deck of 12 cards with a cached sideboard card.
+    ''' </summary>
+    Private Sub GreenDeck()
+        Cache("Llanowar Elves", "Creature - Elf Druid", "G", 1, "Green")
+        Cache("Giant Growth", "Instant", "G", 1, "Green")
+        Cache("Forest", "Basic Land - Forest", "", 0, "Land")
+        NewDeck("Green")
+        Add("Llanowar Elves", 4)
+        Add("Giant Growth", 2)
+        Add("Forest", 6)
+        Add("Giant Growth", 1, True)
+        Settle()
+    End Sub
+
+    <Fact>
+    Public Sub StartsBehindTheReminderWithNoDeck()
+        Assert.Equal("Please Register Deck Lister: ", Ui.Seen(0))
+        Assert.Equal("Deck Lister **Not Registered**", Main.Text)
+        Assert.False(Main.gbAdd.Enabled)
+        Assert.True(System.IO.Directory.Exists(General.InitialDirectory & "\Decks"))
+        Assert.True(Main.mnuActivate.Available)
+    End Sub
+
+    <Fact>
+    Public Sub CardsAreAddedLookedUpAndMarked()
+        NewDeck("Dragons")
+        Assert.Equal("Deck Lister [Dragons] **Not Registered**", Main.Text)
+
+        Add("", 2)
+        Add("Shivan Dragon", 0)
+        Add("shivan dragon", 2)
+        Add("Serra Angel", 1, True)
+        Add("No Such Card", 1)
+        Settle()
+
+        Assert.Equal("Shivan Dragon x2, No Such Card x1", Rows(Main.grdMain))
+        Assert.Equal("Serra Angel x1", Rows(Main.grdSideboard))
+        Dim Dragon As DataGridViewRow = Main.grdMain.Rows(0)
+        Assert.Equal({"Red", "4RR", "6", "Creature — Dragon"}, {Dragon.Cells(Main.colCardColor.Index).Value, Dragon.Cells(Main.colCardCost.Index).Value, Dragon.Cells(Main.colCMC.Index).Value.ToString, Dragon.Cells(Main.colCardType.Index).Value})
+        Assert.Equal({DeckCard.WorkStatus.Ok, DeckCard.WorkStatus.Error}, Deck.CardList.Select(Function(c) c.Status).ToArray)
+        Assert.Equal(DeckCard.WorkStatus.Ok, Deck.Sideboard(0).Status)
+        Assert.IsAssignableFrom(Of Image)(Dragon.Cells(0).Value)
+        Assert.Equal("Cards in main deck: 3 Cards in sideboard: 1 Total Cards: 4", Main.lblQuantity.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CardsMoveBetweenMainDeckAndSideboard()
+        GreenDeck()
+
+        Choose(Main.grdMain, 2)
+        Main.btnMove1ToSide.PerformClick()
+        Settle()
+        Assert.Equal("Llanowar Elves x4, Giant Growth x2, Forest x5", Rows(Main.grdMain))
+        Assert.Equal("Giant Growth x1, Forest x1", Rows(Main.grdSideboard))
+
+        Choose(Main.grdMain, 1)
+        Main.btnMoveAllToSide.PerformClick()
+        Settle()
+        Assert.Equal("Llanowar Elves x4, Forest x5", Rows(Main.grdMain))
+        Assert.Equal("Giant Growth x3, Forest x1", Rows(Main.grdSideboard))
+
+        Choose(Main.grdSideboard, 1)
+        Main.btnMove1ToMain.PerformClick()
+        Settle()
+        Assert.Equal("Llanowar Elves x4, Forest x6", Rows(Main.grdMain))
+        Assert.Equal("Giant Growth x3", Rows(Main.grdSideboard))
+
+        Choose(Main.grdSideboard, 0)
+        Main.btnMoveAllToMain.PerformClick()
+        Settle()
+        Assert.Equal("Llanowar Elves x4, Forest x6, Giant Growth x3", Rows(Main.grdMain))
+        Assert.Equal("", Rows(Main.grdSideboard))
+    End Sub
+
+    <Fact>
+    Public Sub CardsAreRenamedDeletedCountedAndReloaded()
+        GreenDeck()
+
+        Choose(Main.grdMain, 1)
+        Ui.Answer("OK", "Lightning Bolt")
+        Main.mnuRename.PerformClick()
+        Settle()
+        Assert.Equal("Llanowar Elves x4, Forest x6, Lightning Bolt x2", Rows(Main.grdMain))
+
+        Choose(Main.grdMain, 0)
+        Ui.Answer("OK", "3")
+        Main.mnuQuantity.PerformClick()
+        Settle()
+        Choose(Main.grdMain, 1)
+        Main.mnuDeleteCard.PerformClick()
+        Settle()
+        Assert.Equal("Llanowar Elves x3, Lightning Bolt x2", Rows(Main.grdMain))
+
+        Choose(Main.grdMain, 1)
+        Main.ReloadImageToolStripMenuItem.PerformClick()
+        Assert.Equal(DeckCard.WorkStatus.Working, Deck.CardList(1).Status)
+        Settle()
+        Assert.Equal(DeckCard.WorkStatus.Ok, Deck.CardList(1).Status)
+
+        Choose(Main.grdSideboard, 0)
+        Ui.Answer("OK", "4")
+        Main.ToolStripMenuItem9.PerformClick()
+        Settle()
+        Ui.Answer("OK", "Counterspell")
+        Main.ToolStripMenuItem7.PerformClick()
+        Settle()
+        Assert.Equal("Counterspell x4", Rows(Main.grdSideboard))
+        Main.ToolStripMenuItem6.PerformClick()
+        Settle()
+        Main.ToolStripMenuItem8.PerformClick()
+        Settle()
+        Assert.Equal("", Rows(Main.grdSideboard))
+    End Sub
+
+    <Fact>
+    Public Sub DeckIsSavedAndOpened()
+        GreenDeck()
+        Dim FileName As String = System.IO.Path.Combine(Folder, "Green.xml")
+
+        Ui.Answer("Save", FileName)
+        Main.mnuSave.PerformClick()
+        Ui.WaitFor(Function() System.IO.File.Exists(FileName))
+        NewDeck("Other")
+        Assert.Equal("", Rows(Main.grdMain))
+        Ui.Answer("Open", FileName)
+        Main.mnuOpen.PerformClick()
+        Settle()
+
+        Assert.Equal("Deck Lister [Green] **Not Registered**", Main.Text)
+        Assert.Equal("Llanowar Elves x4, Giant Growth x2, Forest x6", Rows(Main.grdMain))
+        Assert.Equal("Giant Growth x1", Rows(Main.grdSideboard))
+    End Sub
+
+    <Theory>
+    <InlineData(0, "Burn.dec")>
+    <InlineData(1, "Burn.mwDeck")>
+    <InlineData(2, "Burn.txt")>
+    <InlineData(3, "Burn.xml")>
+    Public Sub DeckIsExportedAndImportedInEachFormat(ByVal Format As Integer, ByVal File As String)
+        GreenDeck()
+        Dim FileName As String = System.IO.Path.Combine(Folder, File)
+        Dim Export As ToolStripItem = Main.DeckAsToolStripMenuItem.DropDownItems(Format)
+        Dim Import As ToolStripItem = Main.ImportToolStripMenuItem.DropDownItems(Format)
+
+        Ui.Answer("Save", FileName)
+        Export.PerformClick()
+        Ui.WaitFor(Function() System.IO.File.Exists(FileName))
+        NewDeck("Other")
+        Ui.Answer("Open", FileName)
+        Import.PerformClick()
+        Settle()
+
+        Assert.EndsWith(If(Format = 3, "[Green] **Not Registered**", "Burn] **Not Registered**"), Main.Text)
+        Assert.Equal("Llanowar Elves x4, Giant Growth x2, Forest x6", Rows(Main.grdMain))
+        Assert.Equal("Giant Growth x1", Rows(Main.grdSideboard))
+    End Sub
+
+    <Fact>
+    Public Sub ImportingAnotherFormatSaysTheDeckIsNotValid()
+        GreenDeck()
+        Dim FileName As String = System.IO.Path.Combine(Folder, "Green.xml")
+        Ui.Answer("Save", FileName)
+        Main.mnuSaveAs.PerformClick()
+        Ui.WaitFor(Function() System.IO.File.Exists(FileName))
+
+        Ui.Answer("Open", FileName)
+        Ui.Answer("OK")
+        Main.MagicTheGatheringOnlineDeckToolStripMenuItem.PerformClick()
+
+        Assert.Equal("DeckLister: The selected deck is not a valid Magic: The Gathering Online Deck", Ui.Seen.Last)
+    End Sub
+
+    <Fact>
+    Public Sub DeckIsShownAndSavedAsHtmlAndText()
+        GreenDeck()
+        Ui.WaitFor(Function() Main.mnuExport.Enabled)
+
+        For Each Item As ToolStripMenuItem In {Main.mnuExportHTMLByTypeShow, Main.mnuExportHTMLByColorShow, Main.mnuExportTextByTypeShow, Main.mnuExportTextByColorShow, Main.DeckCompositionToolStripMenuItem1}
+            Ui.Answer("Close")
+            Item.PerformClick()
+        Next
+        Dim Shown As String() = Ui.Seen.Skip(Ui.Seen.Count - 5).ToArray
+        Assert.Contains("<b>Creature</b>", Shown(0))
+        Assert.Contains("<b>Green</b>", Shown(1))
+        Assert.Contains("Creature" & Environment.NewLine & "4 Llanowar Elves", Shown(2))
+        Assert.Contains("Land" & Environment.NewLine & "6 Forest", Shown(3))
+        Assert.Contains("Land: 6 (50%)", Shown(4))
+
+        Main.mnuExportHTMLByTypeSave.PerformClick()
+        Main.mnuExportTextByColorSave.PerformClick()
+        Assert.Contains("Llanowar Elves</a> x4", System.IO.File.ReadAllText("Green.html"))
+        Assert.Contains("6 Forest", System.IO.File.ReadAllText("Green.txt"))
+    End Sub
+
+    ''' <summary>
+    ''' The PDF files that the PDF printer has written so far, in the printing user's home.
+    ''' </summary>
+    Private Shared Function Printed() As String()
+        Dim Home As String = System.IO.File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(f) f(0) = Environment.UserName)(5)
+        Dim Folder As String = System.IO.Path.Combine(Home, "PDF")
+        Return If(System.IO.Directory.Exists(Folder), System.IO.Directory.GetFiles(Folder, "*.pdf"), {})
+    End Function
+
+    <Fact>
+    Public Sub ListsAndProxiesArePrinted()
+        GreenDeck()
+        Ui.WaitFor(Function() Main.mnuPrint.Enabled)
+        Dim Before As Integer = Printed().Length
+
+        Ui.Answer("OK")
+        Main.mnuPrintByType.PerformClick()
+        Ui.Answer("OK")
+        Main.mnuPrintByColor.PerformClick()
+        Choose(Main.grdMain, 0)
+        Ui.Answer("OK")
+        Main.mnuPrintProxies_2.PerformClick()
+        Choose(Main.grdSideboard, 0)
+        Ui.Answer("OK")
+        Main.ToolStripMenuItem13.PerformClick()
+        Ui.Answer("Print", Check:=Sub(f) CType(f, fmPrintDeckAsProxies).grdCards.Rows(2).Cells(1).Value = "0")
+        Ui.Answer("OK")
+        Main.PrintEntireDeckAsProxiesToolStripMenuItem.PerformClick()
+
+        Ui.WaitFor(Function() Printed().Length >= Before + 5, 60)
+    End Sub
+
+    <Fact>
+    Public Sub OpeningHandIsDealtFromTenCardsOrMore()
+        GreenDeck()
+        Ui.WaitFor(Function() Main.mnuAnalyze.Enabled)
+        Dim Dealt As Boolean = False
+
+        Ui.Answer("Close", Check:=Sub(f)
+                                      Dim Hand As fmOpeningHand = CType(f, fmOpeningHand)
+                                      Dealt = {Hand.Hand1, Hand.Hand2, Hand.Hand3, Hand.Hand4, Hand.Hand5, Hand.Hand6, Hand.Hand7, Hand.Draw1, Hand.Draw2, Hand.Draw3}.All(Function(p) p.Image IsNot Nothing)
+                                  End Sub)
+        Main.mnuAnalizeOpeningHand.PerformClick()
+        Assert.True(Dealt)
+
+        Choose(Main.grdMain, 2)
+        Ui.Answer("OK", "3")
+        Main.mnuQuantity.PerformClick()
+        Settle()
+        Ui.Answer("OK")
+        Main.mnuAnalizeOpeningHand.PerformClick()
+        Assert.Equal("Deck Lister: You must have at least 10 cards in your deck.", Ui.Seen.Last)
+    End Sub
+
+    <Fact>
+    Public Sub OptionsAreKeptAfterARestart()
+        Main.GathererToolStripMenuItem1.PerformClick()
+        Main.mnuCardImageOutsideFormToolStripMenuItem.PerformClick()
+        Main.CheckForUpdatesToolStripMenuItem.PerformClick()
+        Dim Wanted As Boolean() = {Main.mnuCardImageOutsideFormToolStripMenuItem.Checked, Main.CheckForUpdatesToolStripMenuItem.Checked}
+        Close()
+        Open()
+
+        Assert.True(Main.GathererToolStripMenuItem1.Checked)
+        Assert.False(Main.MagicCardsinfoToolStripMenuItem.Checked)
+        Assert.Equal("Gatherer", Main.GathererToolStripMenuItem.Text)
+        Assert.Equal(Wanted, {Main.mnuCardImageOutsideFormToolStripMenuItem.Checked, Main.CheckForUpdatesToolStripMenuItem.Checked})
+
+        Main.MagicCardsinfoToolStripMenuItem.PerformClick()
+        Main.mnuCardImageOutsideFormToolStripMenuItem.PerformClick()
+        Main.CheckForUpdatesToolStripMenuItem.PerformClick()
+        Close()
+        Open()
+        Assert.True(Main.MagicCardsinfoToolStripMenuItem.Checked)
+        Assert.Equal("MagicCards.Info", Main.GathererToolStripMenuItem.Text)
+        Assert.Equal(Wanted.Select(Function(b) Not b).ToArray, {Main.mnuCardImageOutsideFormToolStripMenuItem.Checked, Main.CheckForUpdatesToolStripMenuItem.Checked})
+    End Sub
+
+    <Fact>
+    Public Sub LoginUploadDownloadAndLogout()
+        Ui.Answer("Login", Check:=Sub(f)
+                                      CType(f, fmLogin).txtUsername.Text = "me"
+                                      CType(f, fmLogin).txtPassword.Text = "secret"
+                                  End Sub)
+        Main.mnuCommunityLogin.PerformClick()
+        Assert.Equal({"me", "secret"}, {General.CurrentUsername, General.CurrentPassword})
+
+        GreenDeck()
+        Dim FileName As String = System.IO.Path.Combine(Folder, "Shared Green.xml")
+        Ui.Answer("Save", FileName)
+        Main.mnuSave.PerformClick()
+        Ui.WaitFor(Function() System.IO.File.Exists(FileName))
+        Ui.Answer("OK")
+        Main.mnuCommunityUpload.PerformClick()
+        Assert.Equal("Deck Lister: Deck Shared Green.xml uploaded.", Ui.Seen.Last)
+
+        Ui.Answer("OK", "Shared Green.xml")
+        Ui.Answer("OK")
+        Main.mnuCommunityDownload.PerformClick()
+        Assert.Equal(System.IO.File.ReadAllText(FileName), System.IO.File.ReadAllText(General.InitialDirectory & "\Decks\Shared Green.xml"))
+
+        Main.mnuCommunityLogout.PerformClick()
+        Assert.Equal({"", ""}, {General.CurrentUsername, General.CurrentPassword})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Main.IsDisposed Then Close()
+        Ui.Dispose()
+    End Sub
+End Class
