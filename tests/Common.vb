@@ -22,12 +22,12 @@ Module Common
     End Function
 
     ''' <summary>
-    ''' Puts a card straight into the collection, with a small picture.
+    ''' Puts a card straight into the collection, with a small picture as wide as 10 plus its name's length.
     ''' </summary>
     Public Sub Cache(ByVal Name As String, ByVal Type As String, ByVal Cost As String, ByVal CMC As Integer, ByVal Color As String)
         Ready()
         Dim Card As New CollectionEntityBase With {.Name = Name, .Type = Type, .ManaCost = Cost, .ConvertedManaCost = CMC, .Color = Color}
-        Using Picture As New Bitmap(20, 28), Stream As New System.IO.MemoryStream
+        Using Picture As New Bitmap(10 + Name.Length, 28), Stream As New System.IO.MemoryStream
             Picture.Save(Stream, Imaging.ImageFormat.Png)
             Card.Image = Stream.ToArray
         End Using

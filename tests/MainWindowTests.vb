@@ -116,33 +116,22 @@ Public Class MainWindowTests
         Assert.Equal("Cards in main deck: 3 Cards in sideboard: 1 Total Cards: 4", Main.lblQuantity.Text)
     End Sub
 
+    Private Sub Move(ByVal Grid As DataGridView, ByVal Row As Integer, ByVal Button As Button, ByVal MainRows As String, ByVal SideboardRows As String)
+        Choose(Grid, Row)
+        Button.PerformClick()
+        Settle()
+        Assert.Equal(MainRows, Rows(Main.grdMain))
+        Assert.Equal(SideboardRows, Rows(Main.grdSideboard))
+    End Sub
+
     <Fact>
     Public Sub CardsMoveBetweenMainDeckAndSideboard()
         GreenDeck()
 
-        Choose(Main.grdMain, 2)
-        Main.btnMove1ToSide.PerformClick()
-        Settle()
-        Assert.Equal("Llanowar Elves x4, Giant Growth x2, Forest x5", Rows(Main.grdMain))
-        Assert.Equal("Giant Growth x1, Forest x1", Rows(Main.grdSideboard))
-
-        Choose(Main.grdMain, 1)
-        Main.btnMoveAllToSide.PerformClick()
-        Settle()
-        Assert.Equal("Llanowar Elves x4, Forest x5", Rows(Main.grdMain))
-        Assert.Equal("Giant Growth x3, Forest x1", Rows(Main.grdSideboard))
-
-        Choose(Main.grdSideboard, 1)
-        Main.btnMove1ToMain.PerformClick()
-        Settle()
-        Assert.Equal("Llanowar Elves x4, Forest x6", Rows(Main.grdMain))
-        Assert.Equal("Giant Growth x3", Rows(Main.grdSideboard))
-
-        Choose(Main.grdSideboard, 0)
-        Main.btnMoveAllToMain.PerformClick()
-        Settle()
-        Assert.Equal("Llanowar Elves x4, Forest x6, Giant Growth x3", Rows(Main.grdMain))
-        Assert.Equal("", Rows(Main.grdSideboard))
+        Move(Main.grdMain, 2, Main.btnMove1ToSide, "Llanowar Elves x4, Giant Growth x2, Forest x5", "Giant Growth x1, Forest x1")
+        Move(Main.grdMain, 1, Main.btnMoveAllToSide, "Llanowar Elves x4, Forest x5", "Giant Growth x3, Forest x1")
+        Move(Main.grdSideboard, 1, Main.btnMove1ToMain, "Llanowar Elves x4, Forest x6", "Giant Growth x3")
+        Move(Main.grdSideboard, 0, Main.btnMoveAllToMain, "Llanowar Elves x4, Forest x6, Giant Growth x3", "")
     End Sub
 
     <Fact>
@@ -284,9 +273,10 @@ Public Class MainWindowTests
         Main.mnuPrintByType.PerformClick()
         Ui.Answer("OK")
         Main.mnuPrintByColor.PerformClick()
-        Choose(Main.grdMain, 0)
+        Choose(Main.grdMain, 1)
         Ui.Answer("OK")
         Main.mnuPrintProxies_2.PerformClick()
+        Assert.Equal(10 + "Giant Growth".Length, DeckLister.IO.Print.ProxyImage.Width)
         Choose(Main.grdSideboard, 0)
         Ui.Answer("OK")
         Main.ToolStripMenuItem13.PerformClick()

@@ -6,18 +6,6 @@ Public Class Apprentice
     ''' sideboard. Lines starting with // are comments.
     ''' </summary>
     Public Function GenerateDeck(ByVal FileName As String) As Dal.Deck Implements I_Importer.GenerateDeck
-        Dim NewDeck As New Dal.Deck
-
-        For Each Line As String In ReadLines(FileName)
-            If Line.StartsWith("//") Then
-                Continue For
-            ElseIf Line.StartsWith("SB:") Then
-                AddLine(Line.Substring(3).Trim, NewDeck.Sideboard)
-            Else
-                AddLine(Line, NewDeck.CardList)
-            End If
-        Next
-
-        Return NewDeck
+        Return ReadMarkedDeck(FileName, Function(Line) Line)
     End Function
 End Class

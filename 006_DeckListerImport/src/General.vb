@@ -1,5 +1,25 @@
 Module General
     ''' <summary>
+    ''' Reads a deck whose sideboard lines start with "SB:". Each line, past that mark, goes through
+    ''' Card to become "quantity name". Lines starting with // are comments.
+    ''' </summary>
+    Public Function ReadMarkedDeck(ByVal FileName As String, ByVal Card As Func(Of String, String)) As Dal.Deck
+        Dim NewDeck As New Dal.Deck
+
+        For Each Line As String In ReadLines(FileName)
+            If Line.StartsWith("//") Then
+                Continue For
+            ElseIf Line.StartsWith("SB:") Then
+                AddLine(Card(Line.Substring(3).Trim), NewDeck.Sideboard)
+            Else
+                AddLine(Card(Line), NewDeck.CardList)
+            End If
+        Next
+
+        Return NewDeck
+    End Function
+
+    ''' <summary>
     ''' The file's lines, trimmed, with blank lines left out.
     ''' </summary>
     Public Function ReadLines(ByVal FileName As String) As List(Of String)
