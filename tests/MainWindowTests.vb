@@ -92,6 +92,14 @@ Public Class MainWindowTests
         Assert.False(Main.gbAdd.Enabled)
         Assert.True(System.IO.Directory.Exists(General.InitialDirectory & "\Decks"))
         Assert.True(Main.mnuActivate.Available)
+
+        Dim Product As String = Nothing
+        Ui.Answer("OK", Check:=Sub(f) Product = CType(f, fmAboutDecklister).LabelProductName.Text)
+        Main.mnuAboutDecklister.PerformClick()
+        Assert.Equal("Deck Lister", Product)
+        Ui.Answer("Cancel")
+        Main.mnuActivate.PerformClick()
+        Assert.Equal("Deck Lister **Not Registered**", Main.Text)
     End Sub
 
     <Fact>
@@ -248,10 +256,16 @@ Public Class MainWindowTests
         Assert.Contains("Land" & Environment.NewLine & "6 Forest", Shown(3))
         Assert.Contains("Land: 6 (50%)", Shown(4))
 
-        Main.mnuExportHTMLByTypeSave.PerformClick()
-        Main.mnuExportTextByColorSave.PerformClick()
-        Assert.Contains("Llanowar Elves</a> x4", System.IO.File.ReadAllText("Green.html"))
-        Assert.Contains("6 Forest", System.IO.File.ReadAllText("Green.txt"))
+        Dim WorkingFolder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Folder
+        Try
+            Main.mnuExportHTMLByTypeSave.PerformClick()
+            Main.mnuExportTextByColorSave.PerformClick()
+        Finally
+            Environment.CurrentDirectory = WorkingFolder
+        End Try
+        Assert.Contains("Llanowar Elves</a> x4", System.IO.File.ReadAllText(System.IO.Path.Combine(Folder, "Green.html")))
+        Assert.Contains("6 Forest", System.IO.File.ReadAllText(System.IO.Path.Combine(Folder, "Green.txt")))
     End Sub
 
     ''' <summary>
@@ -280,11 +294,16 @@ Public Class MainWindowTests
         Choose(Main.grdSideboard, 0)
         Ui.Answer("OK")
         Main.ToolStripMenuItem13.PerformClick()
-        Ui.Answer("Print", Check:=Sub(f) CType(f, fmPrintDeckAsProxies).grdCards.Rows(2).Cells(1).Value = "0")
-        Ui.Answer("OK")
-        Main.PrintEntireDeckAsProxiesToolStripMenuItem.PerformClick()
+        For Each Time As Integer In {1, 2}
+            Ui.Answer("Print", Check:=Sub(f) CType(f, fmPrintDeckAsProxies).grdCards.Rows(2).Cells(1).Value = "0")
+            Ui.Answer("OK")
+            Main.PrintEntireDeckAsProxiesToolStripMenuItem.PerformClick()
+        Next
 
-        Ui.WaitFor(Function() Printed().Length >= Before + 5, 60)
+        Ui.WaitFor(Function() Printed().Length >= Before + 6, 60)
+        ' Six proxies fill one page, the second time as the first.
+        Dim Last As String = Printed().OrderBy(Function(f) System.IO.File.GetLastWriteTime(f)).Last
+        Ui.WaitFor(Function() Text.RegularExpressions.Regex.Matches(System.IO.File.ReadAllText(Last), "/Type\s*/Page[^s]").Count = 1, 10)
     End Sub
 
     <Fact>
@@ -299,6 +318,10 @@ Public Class MainWindowTests
                                   End Sub)
         Main.mnuAnalizeOpeningHand.PerformClick()
         Assert.True(Dealt)
+        Dim Composition As String = Nothing
+        Ui.Answer("Close", Check:=Sub(f) Composition = CType(f, fmDeckComposition).txtComposition.Text)
+        Main.DeckCompisitionToolStripMenuItem.PerformClick()
+        Assert.Contains("Creature: 4 (33%)", Composition)
 
         Choose(Main.grdMain, 2)
         Ui.Answer("OK", "3")

@@ -24,6 +24,7 @@ Public Class Print
     Private Shared m_Initalized As Boolean = False
     Private Shared m_ProxyDeck As New List(Of Bitmap)
     Public Shared Sub SetProxyDeck(ByVal cards As List(Of DeckCard))
+        m_ProxyDeck.Clear()
         For Each Card As DeckCard In cards
             ' Adds one bitmap per copy, so a quantity of 3 adds three images in list order and a
             ' quantity of 0 adds none.
