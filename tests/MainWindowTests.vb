@@ -378,6 +378,10 @@ Public Class MainWindowTests
         Ui.Answer("OK")
         Main.mnuCommunityDownload.PerformClick()
         Assert.Equal(System.IO.File.ReadAllText(FileName), System.IO.File.ReadAllText(General.InitialDirectory & "\Decks\Shared Green.xml"))
+        Ui.Answer("OK", "Never Shared.xml")
+        Ui.Answer("OK")
+        Main.mnuCommunityDownload.PerformClick()
+        Assert.StartsWith("Deck Lister: The deck could not be downloaded", Ui.Seen.Last)
 
         Main.mnuCommunityLogout.PerformClick()
         Assert.Equal({"", ""}, {General.CurrentUsername, General.CurrentPassword})

@@ -273,8 +273,12 @@ Partial Public Class fmMain
     Private Sub mnuCommunityDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommunityDownload.Click
         Dim DeckName As String = CleanBadCharacters(InputBox("Enter the name of the deck to download.", "Deck Lister"))
         If DeckName.Length > 0 Then
-            Upload.Recieve(DeckName, InitialDirectory & "\Decks\" & DeckName)
-            MessageBox.Show("The deck was saved in " & InitialDirectory & "\Decks.", "Deck Lister")
+            Try
+                Upload.Recieve(DeckName, InitialDirectory & "\Decks\" & DeckName)
+                MessageBox.Show("The deck was saved in " & InitialDirectory & "\Decks.", "Deck Lister")
+            Catch ex As Net.WebException
+                MessageBox.Show("The deck could not be downloaded: " & ex.Message, "Deck Lister", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End Try
         End If
     End Sub
 
