@@ -20,6 +20,19 @@ Public Class DalTests
     End Sub
 
     <Fact>
+    Public Sub DeckIsOpenedForReadingAndReleasedWhenItIsNoDeck()
+        Dim FileName As String = TempFile(".xml")
+        DeckLister.IO.IO.SaveDeck(FileName, SampleDeck())
+        Using Reader As New System.IO.FileStream(FileName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
+            Assert.Equal("Sample", DeckLister.IO.IO.OpenDeck(FileName).Name)
+        End Using
+
+        System.IO.File.WriteAllText(FileName, "not a deck")
+        Assert.Throws(Of InvalidOperationException)(Function() DeckLister.IO.IO.OpenDeck(FileName))
+        System.IO.File.Open(FileName, System.IO.FileMode.Open, System.IO.FileAccess.ReadWrite, System.IO.FileShare.None).Dispose()
+    End Sub
+
+    <Fact>
     Public Sub DeckWrittenWithTheStatusNamesOpens()
         Dim FileName As String = TempFile(".xml")
         System.IO.File.WriteAllText(FileName, "<?xml version=""1.0""?><Deck><Name>Old</Name><CardList>" &
@@ -55,6 +68,24 @@ Public Class DalTests
         Assert.NotNull(Found.Image)
         Assert.Single(CollectionDataAccess.GetList(), Function(c) c.Name.ToUpper = "SERRA'S SANCTUM")
         Assert.Null(CollectionDataAccess.GetOneByName("No Such Card"))
+    End Sub
+
+    <Fact>
+    Public Sub LookupsLeaveTheDatabaseFreeForAnotherWriter()
+        Cache("Forest", "Basic Land - Forest", "", 0, "Land")
+        PrefsDataAccess.Save("Free", "yes")
+
+        Assert.NotNull(CollectionDataAccess.GetOneByName("Forest"))
+        Assert.Equal("yes", PrefsDataAccess.GetOneByKey("Free").Value)
+        Using Other As New System.Data.SQLite.SQLiteConnection("Data Source=" & SQLHelper.DatabaseFile & ";Default Timeout=1")
+            Other.Open()
+            Using Command As System.Data.SQLite.SQLiteCommand = Other.CreateCommand
+                Command.CommandText = "UPDATE tblPrefs SET [Value] = 'no' WHERE [Key] = 'Free'"
+                Command.ExecuteNonQuery()
+            End Using
+        End Using
+
+        Assert.Equal("no", PrefsDataAccess.GetOneByKey("Free").Value)
     End Sub
 
     <Fact>

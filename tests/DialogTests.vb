@@ -79,6 +79,19 @@ Public Class DialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub HandIsSetFromEightCardsAndReleasesThePicturesItReplaces()
+        Cache("Forest", "Basic Land - Forest", "", 0, "Land")
+        Using Hand As New fmOpeningHand(Nothing, False)
+            Hand.SetCards(Enumerable.Repeat(New DeckCard("Forest", 1), 8).ToList)
+            Assert.Equal({True, False, False}, {Hand.Draw1, Hand.Draw2, Hand.Draw3}.Select(Function(p) p.Image IsNot Nothing))
+
+            Dim First As Image = Hand.Hand1.Image
+            Hand.SetCards(Enumerable.Repeat(New DeckCard("Forest", 1), 9).ToList)
+            Assert.Throws(Of ArgumentException)(Function() First.Width)
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Settings.TrialStartDate = Nothing
         Settings.TrialExpired = False

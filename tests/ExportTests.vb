@@ -23,6 +23,13 @@ Public Class ExportTests
         Assert.Contains("<title>Small</title>", Octgn)
         Assert.Contains("<maindeck><card id=""0"">Forest</card><card id=""0"">Forest</card></maindeck>", Octgn)
         Assert.Contains("<sideboard><card id=""0"">Naturalize</card></sideboard>", Octgn)
+
+        Dim Lair As New Deck With {.Name = "R&D's <Lair>"}
+        Lair.CardList.Add(New DeckCard(DeckCard.WorkStatus.Ok, "R&D's Secret Lair", 1))
+        Lair.Sideboard.Add(New DeckCard(DeckCard.WorkStatus.Ok, "R&D's Secret Lair", 1))
+        Dim Doc As New Xml.XmlDocument
+        Doc.LoadXml(Exported(New OCTGN, Lair))
+        Assert.Equal({"R&D's <Lair>", "R&D's Secret Lair", "R&D's Secret Lair"}, Doc.SelectNodes("//title | //card").Cast(Of Xml.XmlNode).Select(Function(n) n.InnerText))
     End Sub
 
     <Fact>
@@ -45,6 +52,18 @@ Public Class ExportTests
         Assert.True(ByType.IndexOf("<b>Creature</b>") < ByType.IndexOf("<b>Instant</b>") AndAlso ByType.IndexOf("<b>Enchantment</b>") < ByType.IndexOf("<b>Land</b>"))
         Assert.Contains("Llanowar\sElves$/'>Llanowar Elves</a> x4", ByType)
         Assert.True(ByColor.IndexOf("<b>White</b>") < ByColor.IndexOf("<b>Green</b>") AndAlso ByColor.IndexOf("Giant Growth") < ByColor.IndexOf("Llanowar Elves"))
+
+        Cache("Bonesplitter", "Artifact - Equipment", "1", 1, "Colorless")
+        Cache("Mox Opal", "Legendary Artifact", "0", 0, "Colorless")
+        Cache("Sol Ring", "Artifact", "1", 1, "Colorless")
+        Cache("Gaea's Cradle", "Legendary Land", "", 0, "Land")
+        Dim Artifacts As New Deck With {.Name = "Artifacts"}
+        For Each Name As String In {"Bonesplitter", "Mox Opal", "Sol Ring", "Gaea's Cradle"}
+            Artifacts.CardList.Add(New DeckCard(Name, 1))
+        Next
+        ByType = HTML.Generate(Artifacts, DeckType.ByType)
+        Assert.Single(System.Text.RegularExpressions.Regex.Matches(ByType, "<b>Artifact</b>"))
+        Assert.Contains("Gaea%27s\sCradle$/'>Gaea's Cradle</a>", ByType)
     End Sub
 
     <Fact>

@@ -31,9 +31,13 @@ Public Class MainWindowTests
 
     Private ReadOnly Property Deck() As Deck
         Get
-            Return CType(GetType(fmMain).GetField("CurrentDeck", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Main), Deck)
+            Return CType(Field("CurrentDeck"), Deck)
         End Get
     End Property
+
+    Private Function Field(ByVal Name As String) As Object
+        Return GetType(fmMain).GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Main)
+    End Function
 
     ''' <summary>
     ''' "name xquantity" for each row of the grid.
@@ -171,6 +175,14 @@ Public Class MainWindowTests
         Ui.Answer("OK", "4")
         Main.ToolStripMenuItem9.PerformClick()
         Settle()
+        Ui.Answer("OK", "300")
+        Main.ToolStripMenuItem9.PerformClick()
+        Choose(Main.grdMain, 0)
+        Ui.Answer("OK", "300")
+        Main.mnuQuantity.PerformClick()
+        Settle()
+        Assert.Equal("Llanowar Elves x3, Lightning Bolt x2", Rows(Main.grdMain))
+        Assert.Equal("Giant Growth x4", Rows(Main.grdSideboard))
         Ui.Answer("OK", "Counterspell")
         Main.ToolStripMenuItem7.PerformClick()
         Settle()
@@ -183,6 +195,67 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub SideboardQuantityIsSetWhileTheMainDeckIsEmpty()
+        Cache("Giant Growth", "Instant", "G", 1, "Green")
+        NewDeck("Side")
+        Add("Giant Growth", 1, True)
+        Settle()
+
+        Choose(Main.grdSideboard, 0)
+        Ui.Answer("OK", "3")
+        Main.ToolStripMenuItem9.PerformClick()
+        Settle()
+        Assert.Equal("Giant Growth x3", Rows(Main.grdSideboard))
+    End Sub
+
+    <Fact>
+    Public Sub CardsAreStillLookedUpWhenClosingIsCancelled()
+        GreenDeck()
+
+        Ui.Answer("Cancel")
+        Main.Close()
+        Assert.False(Main.IsDisposed)
+        Add("Shivan Dragon", 1)
+        Settle()
+        Assert.Equal(DeckCard.WorkStatus.Ok, Deck.CardList.Last.Status)
+    End Sub
+
+    <Fact>
+    Public Sub UnreadablePictureShowsThePlaceholderInThePopup()
+        Ready()
+        CollectionDataAccess.Add(New CollectionEntityBase With {.Name = "Torn Card", .Type = "Instant", .ManaCost = "U", .ConvertedManaCost = 1, .Color = "Blue", .Image = {1, 2, 3}})
+        Cache("Forest", "Basic Land - Forest", "", 0, "Land")
+        NewDeck("Torn")
+        Add("Forest", 1)
+        Add("Torn Card", 1)
+        Settle()
+
+        Assert.True(Main.mnuCardImageOutsideFormToolStripMenuItem.Checked)
+        Choose(Main.grdMain, 0)
+        Choose(Main.grdMain, 1)
+        Assert.NotNull(CType(Field("frmPopup"), fmPopup).Image)
+    End Sub
+
+    <Fact>
+    Public Sub FailedUpdateCheckIsQuiet()
+        Dim Closed As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Closed.Start()
+        Dim Stub As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", CType(Closed.LocalEndpoint, Net.IPEndPoint).Port)
+        Closed.Stop()
+        Dim Seen As Integer = Ui.Seen.Count
+        Try
+            Main.CheckForUpdatesToolStripMenuItem1.PerformClick()
+            Ui.Pump(3000)
+        Finally
+            Net.WebRequest.DefaultWebProxy = Stub
+        End Try
+
+        Assert.Equal(Seen, Ui.Seen.Count)
+        Assert.True(Main.Visible)
+    End Sub
+
+    <Fact>
     Public Sub DeckIsSavedAndOpened()
         GreenDeck()
         Dim FileName As String = System.IO.Path.Combine(Folder, "Green.xml")
@@ -192,6 +265,8 @@ Public Class MainWindowTests
         Ui.WaitFor(Function() System.IO.File.Exists(FileName))
         NewDeck("Other")
         Assert.Equal("", Rows(Main.grdMain))
+        Add("Forest", 1)
+        Ui.Answer("No")
         Ui.Answer("Open", FileName)
         Main.mnuOpen.PerformClick()
         Settle()
@@ -199,6 +274,9 @@ Public Class MainWindowTests
         Assert.Equal("Deck Lister [Green] **Not Registered**", Main.Text)
         Assert.Equal("Llanowar Elves x4, Giant Growth x2, Forest x6", Rows(Main.grdMain))
         Assert.Equal("Giant Growth x1", Rows(Main.grdSideboard))
+        Dim Seen As Integer = Ui.Seen.Count
+        Close()
+        Assert.Equal(Seen, Ui.Seen.Count)
     End Sub
 
     <Theory>
@@ -233,11 +311,20 @@ Public Class MainWindowTests
         Main.mnuSaveAs.PerformClick()
         Ui.WaitFor(Function() System.IO.File.Exists(FileName))
 
-        Ui.Answer("Open", FileName)
+        Dim Rejected As String = System.IO.Path.Combine(Folder, "Rejected.txt")
+        System.IO.File.WriteAllText(Rejected, "not a deck")
+
+        Ui.Answer("Open", Rejected)
         Ui.Answer("OK")
         Main.MagicTheGatheringOnlineDeckToolStripMenuItem.PerformClick()
 
         Assert.Equal("DeckLister: The selected deck is not a valid Magic: The Gathering Online Deck", Ui.Seen.Last)
+        Settle()
+        Assert.Equal("Llanowar Elves x4, Giant Growth x2, Forest x6", Rows(Main.grdMain))
+        Add("Forest", 1)
+        Main.mnuSave.PerformClick()
+        Assert.Equal("not a deck", System.IO.File.ReadAllText(Rejected))
+        Assert.Contains("<Quantity>7</Quantity>", System.IO.File.ReadAllText(FileName))
     End Sub
 
     <Fact>
@@ -294,14 +381,17 @@ Public Class MainWindowTests
         Choose(Main.grdSideboard, 0)
         Ui.Answer("OK")
         Main.ToolStripMenuItem13.PerformClick()
+        Add("No Such Card", 1)
+        Settle()
         For Each Time As Integer In {1, 2}
-            Ui.Answer("Print", Check:=Sub(f) CType(f, fmPrintDeckAsProxies).grdCards.Rows(2).Cells(1).Value = "0")
+            Ui.Answer("Print", Check:=Sub(f) CType(f, fmPrintDeckAsProxies).grdCards.Rows(2).Cells(1).Value = "3")
             Ui.Answer("OK")
             Main.PrintEntireDeckAsProxiesToolStripMenuItem.PerformClick()
         Next
 
         Ui.WaitFor(Function() Printed().Length >= Before + 6, 60)
-        ' Six proxies fill one page, the second time as the first.
+        ' Nine proxies fill one page, the second time as the first, and the card that was not
+        ' found is left out.
         Dim Last As String = Printed().OrderBy(Function(f) System.IO.File.GetLastWriteTime(f)).Last
         Ui.WaitFor(Function() Text.RegularExpressions.Regex.Matches(System.IO.File.ReadAllText(Last), "/Type\s*/Page[^s]").Count = 1, 10)
     End Sub
@@ -312,17 +402,25 @@ Public Class MainWindowTests
         Ui.WaitFor(Function() Main.mnuAnalyze.Enabled)
         Dim Dealt As Boolean = False
 
+        Dim Shown As New List(Of Form)
         Ui.Answer("Close", Check:=Sub(f)
+                                      Shown.Add(f)
                                       Dim Hand As fmOpeningHand = CType(f, fmOpeningHand)
                                       Dealt = {Hand.Hand1, Hand.Hand2, Hand.Hand3, Hand.Hand4, Hand.Hand5, Hand.Hand6, Hand.Hand7, Hand.Draw1, Hand.Draw2, Hand.Draw3}.All(Function(p) p.Image IsNot Nothing)
                                   End Sub)
         Main.mnuAnalizeOpeningHand.PerformClick()
         Assert.True(Dealt)
         Dim Composition As String = Nothing
-        Ui.Answer("Close", Check:=Sub(f) Composition = CType(f, fmDeckComposition).txtComposition.Text)
+        Ui.Answer("Close", Check:=Sub(f)
+                                      Shown.Add(f)
+                                      Composition = CType(f, fmDeckComposition).txtComposition.Text
+                                  End Sub)
         Main.DeckCompisitionToolStripMenuItem.PerformClick()
         Assert.Contains("Creature: 4 (33%)", Composition)
+        Assert.True(Shown.Count = 2 AndAlso Shown.All(Function(f) f.IsDisposed))
 
+        ' Cards that were not found are not dealt, so nine found cards are too few.
+        Add("No Such Card", 20)
         Choose(Main.grdMain, 2)
         Ui.Answer("OK", "3")
         Main.mnuQuantity.PerformClick()

@@ -76,7 +76,12 @@ Partial Public Class fmMain
                     ' The preference decides the target: the floating popup or the inline picture
                     ' box. The other one is cleared by the preference and resize handlers.
                     If Pref_CardImage Then
-                        frmPopup.Image = Bitmap.FromStream(New MemoryStream(Temp.Image))
+                        Try
+                            frmPopup.Image = Bitmap.FromStream(New MemoryStream(Temp.Image))
+                        Catch
+                            ' Unreadable image bytes show the placeholder here too.
+                            frmPopup.Image = My.Resources.NoCardImage
+                        End Try
                     Else
                         Try
                             picCardImage.Image = Bitmap.FromStream(New MemoryStream(Temp.Image))
@@ -392,7 +397,7 @@ Partial Public Class fmMain
     Private Sub ToolStripMenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem9.Click
         Dim NewQuantity As String = ""
 
-        If CurrentGridRowIndex > -1 Then
+        If CurrentGridRowIndex_Sideboard > -1 Then
             If grdSideboard.Rows.Count > 0 Then
 
                 ' The current quantity is offered as the default. Cancel returns an empty string,
@@ -400,9 +405,9 @@ Partial Public Class fmMain
                 NewQuantity = InputBox("Enter New Quantity.", "Decklister", CurrentDeck.Sideboard.Item(GetCardIndex(grdSideboard.Rows(CurrentGridRowIndex_Sideboard).Cells(colCardName.Index).Value.ToString, CurrentDeck.Sideboard)).Quantity.ToString)
 
                 If IsNumeric(NewQuantity) Then
-                    ' Zero, negative and non-numeric input leave the quantity unchanged. The grid
-                    ' is reloaded either way.
-                    If CInt(NewQuantity) > 0 Then
+                    ' Zero, negative, above 255 and non-numeric input leave the quantity
+                    ' unchanged. The grid is reloaded either way.
+                    If CInt(NewQuantity) > 0 AndAlso CInt(NewQuantity) <= Byte.MaxValue Then
                         CurrentDeck.Sideboard.Item(GetCardIndex(grdSideboard.Rows(CurrentGridRowIndex_Sideboard).Cells(colCardName.Index).Value.ToString, CurrentDeck.Sideboard)).Quantity = NewQuantity
                         ChangesMade = True
                     End If
@@ -661,6 +666,7 @@ Partial Public Class fmMain
         Else
             NewFM.ShowDialog(Me)
         End If
+        NewFM.Dispose()
 
     End Sub
 
@@ -725,14 +731,16 @@ Partial Public Class fmMain
             ofd.FileName = ""
             If ofd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
 
-                ' Flushed before the old grid is cleared and the new deck loaded, so queued work
+                ' The deck is read first, so a file the importer rejects leaves the open deck, its
+                ' file, grid and queue as they were. The queue is then flushed, so queued work
                 ' starts from this deck's cards only.
+                CurrentDeck = Importer.GenerateDeck(ofd.FileName)
                 CardDataQueue.Flush()
 
                 grdMain.Rows.Clear()
 
                 CurrentFileName = ofd.FileName
-                CurrentDeck = Importer.GenerateDeck(CurrentFileName)
+                ChangesMade = False
 
                 ' With no name in the file, the name comes from the file name.
                 ' "C:\Decks\Burn.v2.dec" gives "Burn.v2.dec", then "Burn", cut at the first dot.

@@ -72,7 +72,9 @@ Partial Public Class fmMain
     End Sub
 
     Private Sub VersionCheckComplete(ByVal sender As Object, ByVal e As System.Net.DownloadStringCompletedEventArgs)
-        If e.Result IsNot Nothing Then
+        CType(sender, WebClient).Dispose()
+        ' A failed check has no result to read and offers no update.
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             Dim strVersion As String = e.Result
 
             ' Any reply that differs from the running version after trimming counts as an update.
@@ -233,8 +235,8 @@ Partial Public Class fmMain
             e.Cancel = True
         End If
 
-        ''Cleanup
-        CardDataQueue.Dispose()
+        ''Cleanup, unless the window stays open
+        If Not e.Cancel Then CardDataQueue.Dispose()
     End Sub
 
     ''' <summary>
@@ -280,10 +282,10 @@ Partial Public Class fmMain
         Dim strQuantity As String = ""
         If Me.CurrentGridRowIndex > -1 AndAlso Me.grdMain.Rows.Count > 0 Then
             ' The entry is found by the card name in the selected row, not by row position. Only
-            ' numeric values above zero are accepted; anything else leaves the quantity unchanged.
+            ' numeric values from 1 to 255 are accepted; anything else leaves the quantity unchanged.
             strQuantity = InputBox("Enter New Quantity.", "Decklister", CurrentDeck.CardList.Item(GetCardIndex(Me.grdMain.Rows.Item(Me.CurrentGridRowIndex).Cells(colCardName.Index).Value.ToString, CurrentDeck.CardList)).Quantity.ToString)
             If IsNumeric(strQuantity) Then
-                If CInt(strQuantity) > 0 Then
+                If CInt(strQuantity) > 0 AndAlso CInt(strQuantity) <= Byte.MaxValue Then
                     CurrentDeck.CardList.Item(GetCardIndex(Me.grdMain.Rows.Item(Me.CurrentGridRowIndex).Cells(colCardName.Index).Value.ToString, CurrentDeck.CardList)).Quantity = CByte(strQuantity)
                     ChangesMade = True
                 End If
@@ -687,14 +689,15 @@ Partial Public Class fmMain
             ofd.InitialDirectory = General.InitialDirectory & "\Decks"
             ofd.FileName = ""
             If ofd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                'Open the file first, so a file that is not a deck leaves the open deck as it was
+                CurrentDeck = IO.IO.OpenDeck(ofd.FileName)
                 'Stop all processing
                 CardDataQueue.Flush()
                 'Wipe the display
                 grdMain.Rows.Clear()
                 'Set Filename 
                 General.CurrentFileName = ofd.FileName
-                'Open the file
-                CurrentDeck = IO.IO.OpenDeck(General.CurrentFileName)
+                ChangesMade = False
                 ''Now that we got that, add every card to the Image queue
                 For Each c As DeckCard In CurrentDeck.CardList
                     ' Only cards missing from the cache are queued. Main deck items carry their
@@ -840,6 +843,7 @@ Partial Public Class fmMain
         Else
             f.ShowDialog(Me)
         End If
+        f.Dispose()
     End Sub
 
 #End Region

@@ -22,9 +22,11 @@ Public Class fmOpeningHand
         Dim CurrentCard As DeckCard
         If Not CurrentDeck Is Nothing Then
             ' Each DeckCard is added once per copy, so the list holds one entry per physical card.
-            ' A quantity of zero or less adds nothing.
+            ' A quantity of zero or less adds nothing, and so does a card with no stored data, such
+            ' as one not found on the card site, as it has no picture to deal.
             For Each CurrentCard In CurrentDeck.CardList
                 CurrentCount = CurrentCard.Quantity
+                If CollectionDataAccess.GetOneByName(CurrentCard.Name) Is Nothing Then CurrentCount = 0
                 Do While (CurrentCount > 0)
                     Cards.Add(CurrentCard)
                     CurrentCount -= 1
@@ -126,18 +128,33 @@ Public Class fmOpeningHand
     End Sub
 
     Private Sub Draw()
+        If Hand1.Image IsNot Nothing Then Hand1.Image.Dispose()
         Hand1.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(0).Name).Image))
+        If Hand2.Image IsNot Nothing Then Hand2.Image.Dispose()
         Hand2.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(1).Name).Image))
+        If Hand3.Image IsNot Nothing Then Hand3.Image.Dispose()
         Hand3.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(2).Name).Image))
+        If Hand4.Image IsNot Nothing Then Hand4.Image.Dispose()
         Hand4.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(3).Name).Image))
+        If Hand5.Image IsNot Nothing Then Hand5.Image.Dispose()
         Hand5.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(4).Name).Image))
+        If Hand6.Image IsNot Nothing Then Hand6.Image.Dispose()
         Hand6.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(5).Name).Image))
+        If Hand7.Image IsNot Nothing Then Hand7.Image.Dispose()
         Hand7.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(6).Name).Image))
 
-        ' With seven cards or fewer, the draw boxes keep whatever images they already held.
+        ' A draw box with no card left for it, as with seven cards, keeps whatever image it
+        ' already held. Each replaced image is disposed.
         If Cards.Count > 7 Then
+            If Draw1.Image IsNot Nothing Then Draw1.Image.Dispose()
             Draw1.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(7).Name).Image))
+        End If
+        If Cards.Count > 8 Then
+            If Draw2.Image IsNot Nothing Then Draw2.Image.Dispose()
             Draw2.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(8).Name).Image))
+        End If
+        If Cards.Count > 9 Then
+            If Draw3.Image IsNot Nothing Then Draw3.Image.Dispose()
             Draw3.Image = System.Drawing.Image.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(Cards(9).Name).Image))
         End If
     End Sub

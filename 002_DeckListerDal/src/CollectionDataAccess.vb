@@ -41,6 +41,7 @@ Public NotInheritable Class CollectionDataAccess
         Else
             ret = Nothing
         End If
+        dr.Close()
 
         Return ret
     End Function
@@ -59,6 +60,7 @@ Public NotInheritable Class CollectionDataAccess
             CurrentItem.Fill(dr)
             ret.Add(CurrentItem)
         Loop
+        dr.Close()
 
         Return ret
     End Function

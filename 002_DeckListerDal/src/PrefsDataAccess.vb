@@ -13,6 +13,7 @@ Public NotInheritable Class PrefsDataAccess
         If dr.Read Then
             ret.Fill(dr)
         End If
+        dr.Close()
 
         Return ret
     End Function

@@ -23,7 +23,7 @@ namespace DeckLister.Web
 
         public static void Recieve(string DeckName, string LocalFileName)
         {
-            Client.DownloadFile("http://www.deckhost.example/decklister/decks/" + DeckName, LocalFileName);
+            Client.DownloadFile("http://www.deckhost.example/decklister/decks/" + System.Uri.EscapeDataString(DeckName), LocalFileName);
         }
         
     }

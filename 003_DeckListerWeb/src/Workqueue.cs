@@ -55,10 +55,11 @@ namespace DeckLister.Web
         private int m_CardID;
         private string m_CardImageURL;
         /// <summary>
-        /// Can be changed between items through SetDataSite; it is read again at each step of the
-        /// current item.
+        /// The site of the current item, taken from m_NextDataSite when the item starts, so
+        /// SetDataSite changes it only between items.
         /// </summary>
         private Site m_DataSite;
+        private Site m_NextDataSite;
         private string[] m_Address;
         private string[] m_CardURL;
         private string[] m_AEther;
@@ -82,6 +83,7 @@ namespace DeckLister.Web
             m_Client = new WebClient();
             m_CardID = 0;
             m_DataSite = Site.MagicCardsInfo;
+            m_NextDataSite = Site.MagicCardsInfo;
             // Each of these arrays holds one entry per Site, in enum order.
             m_Address = new string[] { "http://magiccards.info/card.php?card={0}", "http://gatherer.wizards.com/Pages/Search/Default.aspx?action=advanced&name=+[m/^{0}$/]" };
             m_CardURL = new string[] { "http://magiccards.info{0}", "http://gatherer.wizards.com/Handlers/Image.ashx?multiverseid={0}&type=card" };
@@ -103,7 +105,7 @@ namespace DeckLister.Web
 
         public void SetDataSite(Site TheSite)
         {
-            m_DataSite = TheSite;
+            m_NextDataSite = TheSite;
         }
 
         /// <summary>
@@ -118,11 +120,11 @@ namespace DeckLister.Web
         }
 
         /// <summary>
-        /// The queue is not locked, yet it is dequeued on the polling thread.
+        /// The queue is locked, as it is dequeued on the polling thread.
         /// </summary>
         public void Add(WorkqueueItem NewItem)
         {
-            m_ImageQueue.Enqueue(NewItem);
+            lock (m_ImageQueue) { m_ImageQueue.Enqueue(NewItem); }
         }
 
         /// <summary>
@@ -133,12 +135,15 @@ namespace DeckLister.Web
         {
             while (m_Looping && !m_ExitNow)
             {
-                if (m_ImageQueue.Count > 0)
+                WorkqueueItem NextItem = null;
+                lock (m_ImageQueue) { if (m_ImageQueue.Count > 0) { NextItem = m_ImageQueue.Dequeue(); } }
+                if (NextItem != null)
                 {
                     if (Work_Started != null) { Work_Started(); }
                     m_Busy = true;
 
-                    m_CurrentItem = m_ImageQueue.Dequeue();
+                    m_CurrentItem = NextItem;
+                    m_DataSite = m_NextDataSite;
                     DownloadCardImage();
                     // If m_Busy is never cleared the loop waits forever; only m_ExitNow gets it
                     // out.
@@ -157,11 +162,13 @@ namespace DeckLister.Web
             try
             {
                 // Builds the lookup URL for the current site. A failure to start the request is
-                // swallowed, and then m_Busy stays set.
+                // reported as a null card, and m_Busy is cleared.
                 m_Client.DownloadStringAsync(new Uri(string.Format(m_Address[(int)m_DataSite], m_CurrentItem.Name.Replace("Æther", m_AEther[(int)m_DataSite]).Replace(" ", m_SpaceCharacter[(int)m_DataSite]))));
             }
             catch
             {
+                if (Work_Update != null) { Work_Update(null, m_CurrentItem.Name); }
+                m_Busy = false;
             }
         }
 
@@ -177,19 +184,29 @@ namespace DeckLister.Web
                 // A page holding the site's no-results text counts as "not found".
                 if (m_HTML.IndexOf(m_NoResults[(int)m_DataSite])==-1)
                 {
-                    m_CurrentCard = new CollectionEntityBase();
-                    if (m_DataSite == Site.MagicCardsInfo)
+                    try
                     {
-                        m_CurrentCard = ParseCardData_MagicCardInfo(m_HTML);
-                    }
-                    else
-                    {
-                        m_CurrentCard = ParseCardData_Gatherer(m_HTML);
-                    }
+                        m_CurrentCard = new CollectionEntityBase();
+                        if (m_DataSite == Site.MagicCardsInfo)
+                        {
+                            m_CurrentCard = ParseCardData_MagicCardInfo(m_HTML);
+                        }
+                        else
+                        {
+                            m_CurrentCard = ParseCardData_Gatherer(m_HTML);
+                        }
 
-                    // m_CardImageURL was set as a side effect of the parse just before, so the
-                    // parse has to run first.
-                    m_Client.DownloadDataAsync(new Uri(string.Format(m_CardURL[(int)m_DataSite], m_CardImageURL)));
+                        // m_CardImageURL was set as a side effect of the parse just before, so the
+                        // parse has to run first. A Gatherer page without the details table has
+                        // already been reported and m_Busy cleared.
+                        if (m_Busy) { m_Client.DownloadDataAsync(new Uri(string.Format(m_CardURL[(int)m_DataSite], m_CardImageURL))); }
+                    }
+                    catch
+                    {
+                        // A page that lacks a marker the parse reads fails like a card not found.
+                        if (Work_Update != null) { Work_Update(null, m_CurrentItem.Name); }
+                        m_Busy = false;
+                    }
                 }
                 else
                 {
@@ -293,7 +310,7 @@ namespace DeckLister.Web
 
         /// <summary>
         /// If no details table is found, this method itself reports a null card and clears m_Busy,
-        /// yet it still returns a blank card that the caller goes on to use.
+        /// and returns a blank card, which the caller then leaves alone.
         /// </summary>
         private CollectionEntityBase ParseCardData_Gatherer(string HTML)
         {
@@ -611,13 +628,13 @@ namespace DeckLister.Web
         }
 
         /// <summary>
-        /// Empties the queue and releases a waiting loop. A download still running is left to
-        /// complete.
+        /// Empties the queue and cancels a download still running, whose completion handler then
+        /// reports the card as not found and releases the waiting loop.
         /// </summary>
         public void Flush()
         {
-            m_Busy = false;
-            m_ImageQueue.Clear();
+            m_Client.CancelAsync();
+            lock (m_ImageQueue) { m_ImageQueue.Clear(); }
         }
         
         public delegate void Work_StartedEventHandler();

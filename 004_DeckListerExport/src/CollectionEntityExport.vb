@@ -175,11 +175,17 @@ Public Class CollectionEntityExport_ByType
     End Property
 #End Region
 
+    ''' <summary>
+    ''' Lower rank comes first. Different types of one rank, such as "Artifact" and "Legendary
+    ''' Artifact", are kept apart by type, and then the cards sort by name.
+    ''' </summary>
     Public Function CompareTo(ByVal other As CollectionEntityExport_ByType) As Integer Implements System.IComparable(Of CollectionEntityExport_ByType).CompareTo
         If Me.TypeSort > other.TypeSort Then
             Return 1
         ElseIf Me.TypeSort < other.TypeSort Then
             Return -1
+        ElseIf Me.Type <> other.Type Then
+            Return String.Compare(Me.Type, other.Type)
         Else
             Return String.Compare(Me.Name, other.Name)
         End If

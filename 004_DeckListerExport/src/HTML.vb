@@ -32,7 +32,7 @@ Public Class HTML
             End If
         Next
 
-        ' Sorting by rank and then by name keeps each group's cards adjacent, and the group-change
+        ' Sorting by rank, type and name keeps each group's cards adjacent, and the group-change
         ' check below depends on that.
         colCards.Sort()
 
@@ -52,8 +52,9 @@ Public Class HTML
             End If
 
             ' Spaces become \s for the link's pattern search, so "Giant Growth" becomes
-            ' "Giant\sGrowth".
-            s.Append("<li><a href='" & String.Format(LinkURL, Card.Name.Replace(" ", "\s")) & "'>" & Card.Name & "</a> x" & Card.Count & "</li>" & vbCrLf)
+            ' "Giant\sGrowth". The rest of the name is URL-encoded, so an apostrophe cannot end the
+            ' href.
+            s.Append("<li><a href='" & String.Format(LinkURL, System.Net.WebUtility.UrlEncode(Card.Name).Replace("+", "\s")) & "'>" & Card.Name & "</a> x" & Card.Count & "</li>" & vbCrLf)
         Next
 
         ' Closes the wrappers. On an empty main deck these closing tags are the only output.
@@ -94,7 +95,7 @@ Public Class HTML
                 LastType = Card.Color
             End If
 
-            s.Append("<li><a href='" & String.Format(LinkURL, Card.Name.Replace(" ", "\s")) & "'>" & Card.Name & "</a> x" & Card.Count & "</li>" & vbCrLf)
+            s.Append("<li><a href='" & String.Format(LinkURL, System.Net.WebUtility.UrlEncode(Card.Name).Replace("+", "\s")) & "'>" & Card.Name & "</a> x" & Card.Count & "</li>" & vbCrLf)
         Next
 
         s.Append("</div></div></div></div>")

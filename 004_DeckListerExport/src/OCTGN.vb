@@ -5,7 +5,7 @@ Public Class OCTGN
 
     ''' <summary>
     ''' Writes the whole deck as one line of XML with no line breaks. Every card uses id "0" and is
-    ''' identified only by its name.
+    ''' identified only by its name, escaped as XML text.
     ''' </summary>
     Public Sub SaveDeck(ByVal FileName As String, ByVal CurrentDeck As Dal.Deck) Implements I_DeckExporter.SaveDeck
         Dim db As New StringBuilder
@@ -17,7 +17,7 @@ Public Class OCTGN
         db.Append("<deck>")
         db.Append("<deckinfo>")
         db.Append("<title>")
-        db.Append(CurrentDeck.Name)
+        db.Append(System.Security.SecurityElement.Escape(CurrentDeck.Name))
         db.Append("</title>")
         db.Append("<decktypeid>0</decktypeid>")
         db.Append("<creator/>")
@@ -36,7 +36,7 @@ Public Class OCTGN
             ' Each copy gets its own card element, so a quantity of 3 writes three identical
             ' elements, and 0 or less writes none.
             For count As Integer = 1 To dcard.Quantity
-                db.Append("<card id=""0"">" & dcard.Name & "</card>")
+                db.Append("<card id=""0"">" & System.Security.SecurityElement.Escape(dcard.Name) & "</card>")
             Next
         Next
 
@@ -48,7 +48,7 @@ Public Class OCTGN
 
             For Each dcard As Dal.DeckCard In CurrentDeck.Sideboard
                 For count As Integer = 1 To dcard.Quantity
-                    db.Append("<card id=""0"">" & dcard.Name & "</card>")
+                    db.Append("<card id=""0"">" & System.Security.SecurityElement.Escape(dcard.Name) & "</card>")
                 Next
             Next
 

@@ -7,12 +7,13 @@ Public Module IO
     Private m_XMLREADER As StreamReader
     Public Function OpenDeck(ByVal FileName As String) As Deck
         Dim Dck As New Deck
-        Dim xml As Stream = System.IO.File.Open(FileName, FileMode.Open)
+        ' Opened for reading only, and closed even when the file is not a deck.
+        Using xml As Stream = System.IO.File.Open(FileName, FileMode.Open, FileAccess.Read, FileShare.Read)
 
-        Dim x As XmlSerializer = New XmlSerializer(Dck.GetType())
+            Dim x As XmlSerializer = New XmlSerializer(Dck.GetType())
 
-        Dck = CType(x.Deserialize(xml), Deck)
-        xml.Close()
+            Dck = CType(x.Deserialize(xml), Deck)
+        End Using
 
         ' Status is set again after every load. A card is marked Image only when a card of that
         ' name is found in the collection.

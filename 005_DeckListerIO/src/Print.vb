@@ -26,10 +26,13 @@ Public Class Print
     Public Shared Sub SetProxyDeck(ByVal cards As List(Of DeckCard))
         m_ProxyDeck.Clear()
         For Each Card As DeckCard In cards
+            ' A card with no stored image, such as one not yet found on the card site, is left out.
+            Dim Stored As CollectionEntityBase = CollectionDataAccess.GetOneByName(Card.Name)
+            If Stored Is Nothing OrElse Stored.Image Is Nothing Then Continue For
             ' Adds one bitmap per copy, so a quantity of 3 adds three images in list order and a
             ' quantity of 0 adds none.
             For i As Integer = 1 To Card.Quantity
-                m_ProxyDeck.Add(CType(Image.FromStream(New System.IO.MemoryStream(CollectionDataAccess.GetOneByName(Card.Name).Image)), Bitmap))
+                m_ProxyDeck.Add(CType(Image.FromStream(New System.IO.MemoryStream(Stored.Image)), Bitmap))
 
             Next
         Next
@@ -107,6 +110,8 @@ Public Class Print
         If m_DeckListText.Length > 0 Then
             e.Graphics.DrawString(m_DeckListText, DeckListPrintFont, DeckListBrush, 10, 20)
         End If
+        DeckListPrintFont.Dispose()
+        DeckListBrush.Dispose()
 
     End Sub
     Private Shared Sub ProxyDeckDoc_Print(ByVal sender As Object, ByVal e As PrintPageEventArgs)
@@ -126,10 +131,11 @@ Public Class Print
                     CardColumn = 0
                     CardRow += 1
                     ' Nine cards fill a page as three rows of three. Stop here and ask for another
-                    ' page.
+                    ' page if cards are left, or else start the next job again at the first card.
                     If CardRow = 3 Then
                         CardRow = 0
-                        e.HasMorePages = True
+                        e.HasMorePages = CardIndex < m_ProxyDeck.Count
+                        If Not e.HasMorePages Then CardIndex = 0
                         Exit Do
                     End If
                 End If
