@@ -4,7 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build DeckLister.slnx -nologo -v q
-version=$(sed -n 's:.*<Version>\(.*\)</Version>.*:\1:p' 001_DeckLister/src/DeckLister.vbproj)
+version=$(sed -n 's:.*<Version>\(.*\)</Version>.*:\1:p' DeckLister/src/DeckLister.vbproj)
 port=${STUB_PORT:-8765}
 python3 stubs/server.py "$port" --version "$version" &
 server=$!
