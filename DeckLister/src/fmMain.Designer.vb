@@ -441,6 +441,7 @@ Partial Class fmMain
     Friend WithEvents btnMove1ToMain As System.Windows.Forms.Button
     Friend WithEvents btnMoveAllToMain As System.Windows.Forms.Button
     Friend WithEvents tmrDisplayUpdate As System.Windows.Forms.Timer
+    Friend WithEvents tmrPopupFade As System.Windows.Forms.Timer
     Friend WithEvents Panel4 As System.Windows.Forms.Panel
     Friend WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCardImageOutsideFormToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -500,5 +501,6 @@ Partial Class fmMain
     Friend WithEvents MagicTheGatheringOnlineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OCTGNToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CheckForUpdatesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckForUpdatesToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem22 As System.Windows.Forms.ToolStripSeparator
 End Class
