@@ -186,7 +186,6 @@ namespace DeckLister.Web
                 {
                     try
                     {
-                        m_CurrentCard = new CollectionEntityBase();
                         if (m_DataSite == Site.MagicCardsInfo)
                         {
                             m_CurrentCard = ParseCardData_MagicCardInfo(m_HTML);
@@ -227,14 +226,12 @@ namespace DeckLister.Web
         /// </summary>
         private void AsynchDataComplete(object sender, DownloadDataCompletedEventArgs e)
         {
-            System.IO.MemoryStream ImageStream;
             try
             {
-                ImageStream = new System.IO.MemoryStream(e.Result);
-                m_CurrentCard.Image = ImageStream.ToArray();
+                m_CurrentCard.Image = e.Result;
                 if (Work_Update != null) { Work_Update(m_CurrentCard, m_CurrentItem.Name); }
             }
-            catch (Exception ex)
+            catch
             {
                 if (Work_Update != null) { Work_Update(null, m_CurrentItem.Name); }
             }
@@ -284,7 +281,7 @@ namespace DeckLister.Web
                 CurrentCard.ManaCost = "";
                 CurrentCard.ConvertedManaCost = 0;
             }
-            CurrentCard.Color = GetColor(CurrentCard.ManaCost).ToString();
+            CurrentCard.Color = GetColor(CurrentCard.ManaCost);
             CurrentCard.Text = Parse<string>(HTML, "<b style=\"background: #feffc5;\">", "</b>");
             if (CurrentCard.Text == null || CurrentCard.Text.Length==0)
             {
@@ -344,7 +341,7 @@ namespace DeckLister.Web
                         CurrentCard.ManaCost = "";
                         CurrentCard.ConvertedManaCost = 0;
                     }
-                    CurrentCard.Color = GetColor(CurrentCard.ManaCost).ToString();
+                    CurrentCard.Color = GetColor(CurrentCard.ManaCost);
                     CurrentCard.Text = Parse<string>(HTML, "<b style=\"background: #feffc5;\">", "</b>");
                     if (CurrentCard.Text == null || CurrentCard.Text.Length == 0)
                     {
@@ -425,7 +422,7 @@ namespace DeckLister.Web
         /// symbol, or "Gold" once a second distinct symbol appears. For example, "2RR" gives "Red"
         /// and "1WU" gives "Gold".
         /// </summary>
-        private static object GetColor(string ManaCost)
+        private static string GetColor(string ManaCost)
         {
             string ConvertedCost;
             int i;
@@ -440,8 +437,7 @@ namespace DeckLister.Web
             else
             {
                 SplitCost = RipManaCostToArray(ManaCost);
-                int loopTo = SplitCost.GetUpperBound(0);
-                for (i = 0; i <= loopTo; i++)
+                for (i = 0; i < SplitCost.Length; i++)
                 {
                     SplitCost[i] = SplitCost[i].Replace("{", "").Replace("}", "");
                     if (Information.IsNumeric(SplitCost[i]) == false)
@@ -603,12 +599,9 @@ namespace DeckLister.Web
         private static T Parse<T>(string HTMLData, string StartKey, string EndKey)
         {
             //CURRENTLY ONLY RETURNS STRING AND INTEGER
-            int StartRet, EndRet, RetLength;
+            int EndRet, RetLength;
             object RetVal = null;
-            int StartPos = 0;
-            StartRet = 0;
-            EndRet = 0;
-            StartPos = HTMLData.IndexOf(StartKey) + StartKey.Length;
+            int StartPos = HTMLData.IndexOf(StartKey) + StartKey.Length;
             // A StartKey found at position 0 is treated as not found, the same as a missing key.
             if (StartPos > StartKey.Length && StartPos < HTMLData.Length)
             {
