@@ -173,10 +173,10 @@ Public Class MainWindowTests
 
         Choose(Main.grdSideboard, 0)
         Ui.Answer("OK", "4")
-        Main.ToolStripMenuItem9.PerformClick()
+        Main.mnuSideboardQuantity.PerformClick()
         Settle()
         Ui.Answer("OK", "300")
-        Main.ToolStripMenuItem9.PerformClick()
+        Main.mnuSideboardQuantity.PerformClick()
         Choose(Main.grdMain, 0)
         Ui.Answer("OK", "300")
         Main.mnuQuantity.PerformClick()
@@ -184,12 +184,12 @@ Public Class MainWindowTests
         Assert.Equal("Llanowar Elves x3, Lightning Bolt x2", Rows(Main.grdMain))
         Assert.Equal("Giant Growth x4", Rows(Main.grdSideboard))
         Ui.Answer("OK", "Counterspell")
-        Main.ToolStripMenuItem7.PerformClick()
+        Main.mnuSideboardRename.PerformClick()
         Settle()
         Assert.Equal("Counterspell x4", Rows(Main.grdSideboard))
-        Main.ToolStripMenuItem6.PerformClick()
+        Main.mnuSideboardReloadCardData.PerformClick()
         Settle()
-        Main.ToolStripMenuItem8.PerformClick()
+        Main.mnuSideboardDeleteCard.PerformClick()
         Settle()
         Assert.Equal("", Rows(Main.grdSideboard))
     End Sub
@@ -203,7 +203,7 @@ Public Class MainWindowTests
 
         Choose(Main.grdSideboard, 0)
         Ui.Answer("OK", "3")
-        Main.ToolStripMenuItem9.PerformClick()
+        Main.mnuSideboardQuantity.PerformClick()
         Settle()
         Assert.Equal("Giant Growth x3", Rows(Main.grdSideboard))
     End Sub
@@ -380,7 +380,7 @@ Public Class MainWindowTests
         Assert.Equal(10 + "Giant Growth".Length, DeckLister.IO.Print.ProxyImage.Width)
         Choose(Main.grdSideboard, 0)
         Ui.Answer("OK")
-        Main.ToolStripMenuItem13.PerformClick()
+        Main.mnuSideboardPrintProxies_3.PerformClick()
         Add("No Such Card", 1)
         Settle()
         For Each Time As Integer In {1, 2}

@@ -126,11 +126,11 @@ Partial Public Class fmMain
     Private Sub tmrPopupFade_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrPopupFade.Tick
         ' Static, so the opacity level carries over between ticks. It is written to
         ' frmPopup.Opacity only when Pref_CardImage is set.
-        Static IntenseBuzzSucks As Double = 0
+        Static PopupOpacity As Double = 0
 
         If ShowCard Then
             If Pref_CardImage Then
-                IntenseBuzzSucks = 1
+                PopupOpacity = 1
                 UpdatePopupLocation()
             Else
                 If picCardImage.Image IsNot Nothing Then
@@ -145,13 +145,13 @@ Partial Public Class fmMain
                 If frmPopup.Opacity > 0 Then
                     ' Fades by 0.075 per tick. From 1 the level is 0.25 after 10 ticks and goes
                     ' below zero on the 14th, where it is clamped.
-                    IntenseBuzzSucks -= 0.075
+                    PopupOpacity -= 0.075
                 End If
 
                 ' Form opacity runs from 0 to 1, so a negative level is clamped to zero before it
                 ' is written.
-                If IntenseBuzzSucks < 0 Then
-                    IntenseBuzzSucks = 0
+                If PopupOpacity < 0 Then
+                    PopupOpacity = 0
                 End If
 
             Else
@@ -160,11 +160,11 @@ Partial Public Class fmMain
             End If
         End If
 
-        ' This runs after both branches, so the popup's opacity always matches IntenseBuzzSucks.
+        ' This runs after both branches, so the popup's opacity always matches PopupOpacity.
         ' Its image is dropped only once it is fully transparent.
         If Pref_CardImage Then
-            frmPopup.Opacity = IntenseBuzzSucks
-            If IntenseBuzzSucks <= 0 Then
+            frmPopup.Opacity = PopupOpacity
+            If PopupOpacity <= 0 Then
                 frmPopup.Image = Nothing
             End If
         End If
@@ -372,7 +372,7 @@ Partial Public Class fmMain
 
 #End Region
 
-    Private Sub ToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem6.Click
+    Private Sub mnuSideboardReloadCardData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardReloadCardData.Click
         Dim WI As New WorkqueueItem
 
         ' Requires a selected sideboard row and a non-empty grid before the card is marked Added
@@ -394,7 +394,7 @@ Partial Public Class fmMain
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem9.Click
+    Private Sub mnuSideboardQuantity_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardQuantity.Click
         Dim NewQuantity As String = ""
 
         If CurrentGridRowIndex_Sideboard > -1 Then
@@ -550,7 +550,7 @@ Partial Public Class fmMain
         End If
     End Sub
 
-    Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
+    Private Sub mnuSideboardRename_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardRename.Click
         Dim CardName As String = ""
         Dim dc As New DeckCard
         Dim index As Integer
@@ -576,7 +576,7 @@ Partial Public Class fmMain
 
     End Sub
 
-    Private Sub ToolStripMenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click
+    Private Sub mnuSideboardDeleteCard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardDeleteCard.Click
 
         If CurrentGridRowIndex_Sideboard > -1 Then
             If grdSideboard.Rows.Count > 0 Then
@@ -589,44 +589,44 @@ Partial Public Class fmMain
         ReloadImages = True
     End Sub
 
-    Private Sub ToolStripMenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem11.Click
+    Private Sub mnuSideboardPrintProxies_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardPrintProxies_1.Click
         Print.ProxyCount = 1
         ' Same as the main deck proxies, but colDeckIndex indexes CurrentDeck.Sideboard.
         Print.ProxyImage = Bitmap.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(CurrentDeck.Sideboard(grdSideboard.Rows(CurrentGridRowIndex_Sideboard).Cells(colDeckIndex.Index).Value).Name).Image))
         Print.Print(pfd, Print.PrintMode.Proxy)
     End Sub
 
-    Private Sub ToolStripMenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem12.Click
+    Private Sub mnuSideboardPrintProxies_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardPrintProxies_2.Click
         Print.ProxyCount = 2
         Print.ProxyImage = Bitmap.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(CurrentDeck.Sideboard(grdSideboard.Rows(CurrentGridRowIndex_Sideboard).Cells(colDeckIndex.Index).Value).Name).Image))
         Print.Print(pfd, Print.PrintMode.Proxy)
     End Sub
 
-    Private Sub ToolStripMenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem13.Click
+    Private Sub mnuSideboardPrintProxies_3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardPrintProxies_3.Click
         Print.ProxyCount = 3
         Print.ProxyImage = Bitmap.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(CurrentDeck.Sideboard(grdSideboard.Rows(CurrentGridRowIndex_Sideboard).Cells(colDeckIndex.Index).Value).Name).Image))
         Print.Print(pfd, Print.PrintMode.Proxy)
     End Sub
 
-    Private Sub ToolStripMenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem14.Click
+    Private Sub mnuSideboardPrintProxies_4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardPrintProxies_4.Click
         Print.ProxyCount = 4
         Print.ProxyImage = Bitmap.FromStream(New MemoryStream(CollectionDataAccess.GetOneByName(CurrentDeck.Sideboard(grdSideboard.Rows(CurrentGridRowIndex_Sideboard).Cells(colDeckIndex.Index).Value).Name).Image))
         Print.Print(pfd, Print.PrintMode.Proxy)
     End Sub
 
-    Private Sub ToolStripMenuItem16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem16.Click
+    Private Sub mnuSideboardShuffleAndCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardShuffleAndCut.Click
         NavToPriceSite("http://www.shuffleandcut.com/content/page/game/game/1/edition/dig:{0}", Me.grdSideboard, CurrentGridRowIndex_Sideboard)
     End Sub
 
-    Private Sub ToolStripMenuItem17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem17.Click
+    Private Sub mnuSideboardSmedlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardSmedlock.Click
         NavToPriceSite("http://smedlock.com/Merchant2/merchant.mvc?search={0}&store_code=S&screen=SRCH", Me.grdSideboard, CurrentGridRowIndex_Sideboard)
     End Sub
 
-    Private Sub ToolStripMenuItem18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem18.Click
+    Private Sub mnuSideboardMTGFanatic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardMTGFanatic.Click
         NavToPriceSite("http://www.mtgfanatic.com/store/viewproducts.aspx?Search={0}", Me.grdSideboard, CurrentGridRowIndex_Sideboard)
     End Sub
 
-    Private Sub ToolStripMenuItem19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem19.Click
+    Private Sub mnuSideboardTrollAndToad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSideboardTrollAndToad.Click
         NavToPriceSite("http://www.trollandtoad.com/products/search.php?searchmode=basic&search_words={0}&search_category=1041&Image1.x=0&Image1.y=0", Me.grdSideboard, CurrentGridRowIndex_Sideboard)
     End Sub
 
@@ -723,7 +723,7 @@ Partial Public Class fmMain
     ''' the prompt or the file dialog is cancelled.
     ''' </summary>
     Private Sub ImportDeck(ByVal Filter As String, ByVal Importer As Import.I_Importer)
-        Dim SleepCounter As Integer = 0
+        Dim CardIndex As Integer = 0
 
         If SavePrompt() Then
             ofd.Filter = Filter
@@ -752,11 +752,11 @@ Partial Public Class fmMain
                 For Each dc As DeckCard In CurrentDeck.CardList
                     ' Queues only cards with no stored data.
                     If CollectionDataAccess.GetOneByName(dc.Name) Is Nothing Then
-                        CardDataQueue.Add(New WorkqueueItem(dc.Name, SleepCounter))
+                        CardDataQueue.Add(New WorkqueueItem(dc.Name, CardIndex))
                     End If
                     ' Counts every main deck card, including ones not queued. Three cards where
                     ' the second is already stored are queued with 0 and 2.
-                    SleepCounter += 1
+                    CardIndex += 1
                 Next
 
                 For Each dc As DeckCard In CurrentDeck.Sideboard

@@ -76,12 +76,12 @@ Partial Class fmMain
         Me.GathererToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem("Gatherer")
         Me.mnuHelp = New System.Windows.Forms.ToolStripMenuItem("&Help")
         Me.CheckForUpdatesToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem("Check For Updates")
-        Me.ToolStripMenuItem22 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuActivate = New System.Windows.Forms.ToolStripMenuItem("Activate")
         Me.mnuAboutDecklister = New System.Windows.Forms.ToolStripMenuItem("About Deck Lister")
         Me.mnuMain = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ReloadImageToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem("Reload Card Data")
-        Me.ToolStripMenuItem21 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuRename = New System.Windows.Forms.ToolStripMenuItem("Rename")
         Me.mnuDeleteCard = New System.Windows.Forms.ToolStripMenuItem("Delete")
         Me.mnuQuantity = New System.Windows.Forms.ToolStripMenuItem("Set Quantity")
@@ -96,23 +96,23 @@ Partial Class fmMain
         Me.MTGFanaticToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem("MTG Fanatic")
         Me.TrollAndToadToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem("Troll and Toad")
         Me.mnuSideboard = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripMenuItem("Reload Card Data")
+        Me.mnuSideboardReloadCardData = New System.Windows.Forms.ToolStripMenuItem("Reload Card Data")
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripMenuItem("Rename")
-        Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripMenuItem("Delete")
-        Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem("Set Quantity")
+        Me.mnuSideboardRename = New System.Windows.Forms.ToolStripMenuItem("Rename")
+        Me.mnuSideboardDeleteCard = New System.Windows.Forms.ToolStripMenuItem("Delete")
+        Me.mnuSideboardQuantity = New System.Windows.Forms.ToolStripMenuItem("Set Quantity")
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripMenuItem10 = New System.Windows.Forms.ToolStripMenuItem("Print Proxies")
-        Me.ToolStripMenuItem11 = New System.Windows.Forms.ToolStripMenuItem("1")
-        Me.ToolStripMenuItem12 = New System.Windows.Forms.ToolStripMenuItem("2")
-        Me.ToolStripMenuItem13 = New System.Windows.Forms.ToolStripMenuItem("3")
-        Me.ToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem("4")
-        Me.ToolStripMenuItem20 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripMenuItem15 = New System.Windows.Forms.ToolStripMenuItem("Price")
-        Me.ToolStripMenuItem16 = New System.Windows.Forms.ToolStripMenuItem("Shuffle and Cut")
-        Me.ToolStripMenuItem17 = New System.Windows.Forms.ToolStripMenuItem("Smedlock")
-        Me.ToolStripMenuItem18 = New System.Windows.Forms.ToolStripMenuItem("MTG Fanatic")
-        Me.ToolStripMenuItem19 = New System.Windows.Forms.ToolStripMenuItem("Troll and Toad")
+        Me.mnuSideboardPrintProxies = New System.Windows.Forms.ToolStripMenuItem("Print Proxies")
+        Me.mnuSideboardPrintProxies_1 = New System.Windows.Forms.ToolStripMenuItem("1")
+        Me.mnuSideboardPrintProxies_2 = New System.Windows.Forms.ToolStripMenuItem("2")
+        Me.mnuSideboardPrintProxies_3 = New System.Windows.Forms.ToolStripMenuItem("3")
+        Me.mnuSideboardPrintProxies_4 = New System.Windows.Forms.ToolStripMenuItem("4")
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuSideboardPrice = New System.Windows.Forms.ToolStripMenuItem("Price")
+        Me.mnuSideboardShuffleAndCut = New System.Windows.Forms.ToolStripMenuItem("Shuffle and Cut")
+        Me.mnuSideboardSmedlock = New System.Windows.Forms.ToolStripMenuItem("Smedlock")
+        Me.mnuSideboardMTGFanatic = New System.Windows.Forms.ToolStripMenuItem("MTG Fanatic")
+        Me.mnuSideboardTrollAndToad = New System.Windows.Forms.ToolStripMenuItem("Troll and Toad")
         Me.gbAdd = New System.Windows.Forms.GroupBox()
         Me.txtName = New System.Windows.Forms.TextBox()
         Me.numQTY = New System.Windows.Forms.NumericUpDown()
@@ -181,21 +181,21 @@ Partial Class fmMain
         Me.CheckForUpdatesToolStripMenuItem.CheckOnClick = True
         Me.mnuCommunity.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCommunityLogin, Me.mnuCommunityUpload, Me.mnuCommunityDownload, Me.mnuCommunityLogout})
         Me.mnuLinks.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GathererToolStripMenuItem})
-        Me.mnuHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CheckForUpdatesToolStripMenuItem1, Me.ToolStripMenuItem22, Me.mnuActivate, Me.mnuAboutDecklister})
+        Me.mnuHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CheckForUpdatesToolStripMenuItem1, Me.ToolStripSeparator5, Me.mnuActivate, Me.mnuAboutDecklister})
         Me.MenuStrip1.Name = "MenuStrip1"
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ReloadImageToolStripMenuItem, Me.ToolStripMenuItem21, Me.mnuRename, Me.mnuDeleteCard, Me.mnuQuantity, Me.mnuPrintProxies, Me.mnuPrice})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ReloadImageToolStripMenuItem, Me.ToolStripSeparator4, Me.mnuRename, Me.mnuDeleteCard, Me.mnuQuantity, Me.mnuPrintProxies, Me.mnuPrice})
         Me.mnuPrintProxies.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPrintProxies_1, Me.mnuPrintProxies_2, Me.mnuPrintProxies_3, Me.mnuPrintProxies_4})
         Me.mnuPrice.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ShuffleAndCutToolStripMenuItem, Me.SmedlockToolStripMenuItem, Me.MTGFanaticToolStripMenuItem, Me.TrollAndToadToolStripMenuItem})
         Me.mnuMain.Name = "mnuMain"
         '
         'mnuSideboard
         '
-        Me.mnuSideboard.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem6, Me.ToolStripSeparator1, Me.ToolStripMenuItem7, Me.ToolStripMenuItem8, Me.ToolStripMenuItem9, Me.ToolStripSeparator2, Me.ToolStripMenuItem10, Me.ToolStripMenuItem20, Me.ToolStripMenuItem15})
-        Me.ToolStripMenuItem10.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem11, Me.ToolStripMenuItem12, Me.ToolStripMenuItem13, Me.ToolStripMenuItem14})
-        Me.ToolStripMenuItem15.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem16, Me.ToolStripMenuItem17, Me.ToolStripMenuItem18, Me.ToolStripMenuItem19})
+        Me.mnuSideboard.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSideboardReloadCardData, Me.ToolStripSeparator1, Me.mnuSideboardRename, Me.mnuSideboardDeleteCard, Me.mnuSideboardQuantity, Me.ToolStripSeparator2, Me.mnuSideboardPrintProxies, Me.ToolStripSeparator3, Me.mnuSideboardPrice})
+        Me.mnuSideboardPrintProxies.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSideboardPrintProxies_1, Me.mnuSideboardPrintProxies_2, Me.mnuSideboardPrintProxies_3, Me.mnuSideboardPrintProxies_4})
+        Me.mnuSideboardPrice.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuSideboardShuffleAndCut, Me.mnuSideboardSmedlock, Me.mnuSideboardMTGFanatic, Me.mnuSideboardTrollAndToad})
         Me.mnuSideboard.Name = "mnuSideboard"
         '
         'gbAdd
@@ -447,24 +447,24 @@ Partial Class fmMain
     Friend WithEvents mnuCardImageOutsideFormToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents picCardImage As System.Windows.Forms.PictureBox
     Friend WithEvents mnuSideboard As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardReloadCardData As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardRename As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardDeleteCard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardQuantity As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem15 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem16 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem17 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem18 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem19 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem20 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripMenuItem21 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSideboardPrintProxies As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardPrintProxies_1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardPrintProxies_2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardPrintProxies_3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardPrintProxies_4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardPrice As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardShuffleAndCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardSmedlock As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardMTGFanatic As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSideboardTrollAndToad As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents PrintEntireDeckAsProxiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuActivate As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuAboutDecklister As System.Windows.Forms.ToolStripMenuItem
@@ -502,5 +502,5 @@ Partial Class fmMain
     Friend WithEvents OCTGNToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CheckForUpdatesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CheckForUpdatesToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem22 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
 End Class

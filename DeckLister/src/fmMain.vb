@@ -430,17 +430,17 @@ Partial Public Class fmMain
     ''' <summary>
     ''' Row i of each grid is taken to be item i of its list. This holds only because LoadMainDeck
     ''' and LoadSideboard add rows in list order. Any change to a list must also set ReloadData so
-    ''' the grids are rebuilt before this runs. Column 0 holds the status icon.
+    ''' the grids are rebuilt before this runs. The status icon goes in the first column.
     ''' </summary>
     Public Sub UpdateImageStatus()
         Dim i As Integer = 0
         For Each dc As DeckCard In CurrentDeck.CardList
             If dc.Status = DeckCard.WorkStatus.Waiting Then
-                grdMain.Rows.Item(i).Cells(0).Value = My.Resources.hourglass
+                grdMain.Rows.Item(i).Cells(colDataStatus.Index).Value = My.Resources.hourglass
             ElseIf dc.Status = DeckCard.WorkStatus.Success Then
-                grdMain.Rows.Item(i).Cells(0).Value = My.Resources.tick
+                grdMain.Rows.Item(i).Cells(colDataStatus.Index).Value = My.Resources.tick
             Else
-                grdMain.Rows.Item(i).Cells(0).Value = My.Resources.exclamation
+                grdMain.Rows.Item(i).Cells(colDataStatus.Index).Value = My.Resources.exclamation
             End If
             i += 1
         Next
@@ -448,11 +448,11 @@ Partial Public Class fmMain
         i = 0
         For Each dc As DeckCard In CurrentDeck.Sideboard
             If dc.Status = DeckCard.WorkStatus.Waiting Then
-                Me.grdSideboard.Rows.Item(i).Cells(0).Value = My.Resources.hourglass
+                Me.grdSideboard.Rows.Item(i).Cells(colDataStatus.Index).Value = My.Resources.hourglass
             ElseIf dc.Status = DeckCard.WorkStatus.Success Then
-                Me.grdSideboard.Rows.Item(i).Cells(0).Value = My.Resources.tick
+                Me.grdSideboard.Rows.Item(i).Cells(colDataStatus.Index).Value = My.Resources.tick
             Else
-                Me.grdSideboard.Rows.Item(i).Cells(0).Value = My.Resources.exclamation
+                Me.grdSideboard.Rows.Item(i).Cells(colDataStatus.Index).Value = My.Resources.exclamation
             End If
             i += 1
         Next

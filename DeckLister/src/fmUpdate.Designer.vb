@@ -22,23 +22,23 @@ Partial Class fmUpdate
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.btnRegister = New System.Windows.Forms.Button
+        Me.btnDownload = New System.Windows.Forms.Button
         Me.btnContinue = New System.Windows.Forms.Button
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.lblInfo = New System.Windows.Forms.Label
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
         '
-        'btnRegister
+        'btnDownload
         '
-        Me.btnRegister.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.btnRegister.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.btnRegister.Location = New System.Drawing.Point(5, 55)
-        Me.btnRegister.Name = "btnRegister"
-        Me.btnRegister.Size = New System.Drawing.Size(75, 23)
-        Me.btnRegister.TabIndex = 6
-        Me.btnRegister.Text = "Download"
-        Me.btnRegister.UseVisualStyleBackColor = True
+        Me.btnDownload.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnDownload.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.btnDownload.Location = New System.Drawing.Point(5, 55)
+        Me.btnDownload.Name = "btnDownload"
+        Me.btnDownload.Size = New System.Drawing.Size(75, 23)
+        Me.btnDownload.TabIndex = 6
+        Me.btnDownload.Text = "Download"
+        Me.btnDownload.UseVisualStyleBackColor = True
         '
         'btnContinue
         '
@@ -81,7 +81,7 @@ Partial Class fmUpdate
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(284, 83)
-        Me.Controls.Add(Me.btnRegister)
+        Me.Controls.Add(Me.btnDownload)
         Me.Controls.Add(Me.btnContinue)
         Me.Controls.Add(Me.Panel1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -96,7 +96,7 @@ Partial Class fmUpdate
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents btnRegister As System.Windows.Forms.Button
+    Friend WithEvents btnDownload As System.Windows.Forms.Button
     Friend WithEvents btnContinue As System.Windows.Forms.Button
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents lblInfo As System.Windows.Forms.Label

@@ -1,6 +1,6 @@
 Public Class fmUpdate
 
-    Private Sub btnRegister_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRegister.Click
+    Private Sub btnDownload_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownload.Click
 
         ' Opens the page in the default browser. The button's DialogResult then closes the dialog
         ' with OK.
