@@ -133,14 +133,14 @@ Partial Class fmMain
         Me.colCardQuantity = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colDeckIndex = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.grdSideboard = New System.Windows.Forms.DataGridView()
-        Me.DataGridViewImageColumn1 = New System.Windows.Forms.DataGridViewImageColumn()
-        Me.DataGridViewTextBoxColumn1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.DataGridViewTextBoxColumn2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.DataGridViewTextBoxColumn3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colSideboardDataStatus = New System.Windows.Forms.DataGridViewImageColumn()
+        Me.colSideboardCardName = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colSideboardCardColor = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colSideboardCardCost = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colSideboardCMC = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.DataGridViewTextBoxColumn4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.DataGridViewTextBoxColumn5 = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.DataGridViewTextBoxColumn6 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colSideboardCardType = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colSideboardCardQuantity = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colSideboardDeckIndex = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.btnMove1ToSide = New System.Windows.Forms.Button()
         Me.btnMoveAllToSide = New System.Windows.Forms.Button()
         Me.btnMove1ToMain = New System.Windows.Forms.Button()
@@ -281,30 +281,30 @@ Partial Class fmMain
         '
         'grdSideboard
         '
-        Me.DataGridViewImageColumn1.Name = "DataGridViewImageColumn1"
-        Me.DataGridViewImageColumn1.HeaderText = ""
-        Me.DataGridViewImageColumn1.Width = 24
-        Me.DataGridViewTextBoxColumn1.Name = "DataGridViewTextBoxColumn1"
-        Me.DataGridViewTextBoxColumn1.HeaderText = "Name"
-        Me.DataGridViewTextBoxColumn1.Width = 170
-        Me.DataGridViewTextBoxColumn2.Name = "DataGridViewTextBoxColumn2"
-        Me.DataGridViewTextBoxColumn2.HeaderText = "Color"
-        Me.DataGridViewTextBoxColumn2.Width = 70
-        Me.DataGridViewTextBoxColumn3.Name = "DataGridViewTextBoxColumn3"
-        Me.DataGridViewTextBoxColumn3.HeaderText = "Cost"
-        Me.DataGridViewTextBoxColumn3.Width = 60
+        Me.colSideboardDataStatus.Name = "colSideboardDataStatus"
+        Me.colSideboardDataStatus.HeaderText = ""
+        Me.colSideboardDataStatus.Width = 24
+        Me.colSideboardCardName.Name = "colSideboardCardName"
+        Me.colSideboardCardName.HeaderText = "Name"
+        Me.colSideboardCardName.Width = 170
+        Me.colSideboardCardColor.Name = "colSideboardCardColor"
+        Me.colSideboardCardColor.HeaderText = "Color"
+        Me.colSideboardCardColor.Width = 70
+        Me.colSideboardCardCost.Name = "colSideboardCardCost"
+        Me.colSideboardCardCost.HeaderText = "Cost"
+        Me.colSideboardCardCost.Width = 60
         Me.colSideboardCMC.Name = "colSideboardCMC"
         Me.colSideboardCMC.HeaderText = "CMC"
         Me.colSideboardCMC.Width = 40
-        Me.DataGridViewTextBoxColumn4.Name = "DataGridViewTextBoxColumn4"
-        Me.DataGridViewTextBoxColumn4.HeaderText = "Type"
-        Me.DataGridViewTextBoxColumn4.Width = 130
-        Me.DataGridViewTextBoxColumn5.Name = "DataGridViewTextBoxColumn5"
-        Me.DataGridViewTextBoxColumn5.HeaderText = "Qty"
-        Me.DataGridViewTextBoxColumn5.Width = 40
-        Me.DataGridViewTextBoxColumn6.Name = "DataGridViewTextBoxColumn6"
-        Me.DataGridViewTextBoxColumn6.Visible = False
-        Me.grdSideboard.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewImageColumn1, Me.DataGridViewTextBoxColumn1, Me.DataGridViewTextBoxColumn2, Me.DataGridViewTextBoxColumn3, Me.colSideboardCMC, Me.DataGridViewTextBoxColumn4, Me.DataGridViewTextBoxColumn5, Me.DataGridViewTextBoxColumn6})
+        Me.colSideboardCardType.Name = "colSideboardCardType"
+        Me.colSideboardCardType.HeaderText = "Type"
+        Me.colSideboardCardType.Width = 130
+        Me.colSideboardCardQuantity.Name = "colSideboardCardQuantity"
+        Me.colSideboardCardQuantity.HeaderText = "Qty"
+        Me.colSideboardCardQuantity.Width = 40
+        Me.colSideboardDeckIndex.Name = "colSideboardDeckIndex"
+        Me.colSideboardDeckIndex.Visible = False
+        Me.grdSideboard.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colSideboardDataStatus, Me.colSideboardCardName, Me.colSideboardCardColor, Me.colSideboardCardCost, Me.colSideboardCMC, Me.colSideboardCardType, Me.colSideboardCardQuantity, Me.colSideboardDeckIndex})
         Me.grdSideboard.ContextMenuStrip = Me.mnuSideboard
         Me.grdSideboard.Location = New System.Drawing.Point(12, 390)
         Me.grdSideboard.Name = "grdSideboard"
@@ -476,14 +476,14 @@ Partial Class fmMain
     Friend WithEvents colCardType As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colCardQuantity As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colDeckIndex As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewImageColumn1 As System.Windows.Forms.DataGridViewImageColumn
-    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSideboardDataStatus As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents colSideboardCardName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSideboardCardColor As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSideboardCardCost As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colSideboardCMC As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn5 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DataGridViewTextBoxColumn6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSideboardCardType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSideboardCardQuantity As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSideboardDeckIndex As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DeckCompisitionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CollectCardDataFromToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MagicCardsinfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
