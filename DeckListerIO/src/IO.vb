@@ -6,11 +6,11 @@ Imports System.IO
 Public Module IO
     Private m_XMLREADER As StreamReader
     Public Function OpenDeck(ByVal FileName As String) As Deck
-        Dim Dck As New Deck
+        Dim Dck As Deck
         ' Opened for reading only, and closed even when the file is not a deck.
         Using xml As Stream = System.IO.File.Open(FileName, FileMode.Open, FileAccess.Read, FileShare.Read)
 
-            Dim x As XmlSerializer = New XmlSerializer(Dck.GetType())
+            Dim x As New XmlSerializer(GetType(Deck))
 
             Dck = CType(x.Deserialize(xml), Deck)
         End Using
